@@ -151,7 +151,7 @@ Partial Public Class frmMT0401
         If lblOutTenpoNM.Text <> "未登録" And txtInTenpo.Enabled = False Then
 
             If txtOutTenpo.Text = txtInTenpo.Text Then
-                Dim strMsg As String = "出荷" & XmlTENPO & "と入荷" & XmlTENPO & "が同じです。"
+                Dim strMsg As String = "出荷" & mXml画面定義.XmlTENPO & "と入荷" & mXml画面定義.XmlTENPO & "が同じです。"
                 Windows.Forms.MessageBox.Show(strMsg, "確認", _
                     MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 txtOutTenpo.Focus()
@@ -175,7 +175,7 @@ Partial Public Class frmMT0401
                 ' mblnChk_Cancel is set by code that fills or focuses fields.
                 If mblnFlagTenpoOutMouse = False And mblnChk_Cancel = False Then
 
-                    Dim strMsg As String = "出荷" & XmlTENPO & "と入荷" & XmlTENPO & "が同じです。"
+                    Dim strMsg As String = "出荷" & mXml画面定義.XmlTENPO & "と入荷" & mXml画面定義.XmlTENPO & "が同じです。"
                     Windows.Forms.MessageBox.Show(strMsg, "確認", _
                         MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     txtInTenpo.Focus()
@@ -321,11 +321,11 @@ Partial Public Class frmMT0401
                     Case ""
                         Select Case lngI
                             Case 3      '出荷店舗
-                                strMsg = "出荷" & XmlTENPO & "番号の入力がありません"
+                                strMsg = "出荷" & mXml画面定義.XmlTENPO & "番号の入力がありません"
                             Case 4      '入荷店舗
-                                strMsg = "入荷" & XmlTENPO & "番号の入力がありません"
+                                strMsg = "入荷" & mXml画面定義.XmlTENPO & "番号の入力がありません"
                             Case 5
-                                strMsg = XmlTANTO & "の入力がありません"
+                                strMsg = mXml画面定義.XmlTANTO & "の入力がありません"
                             Case 7
                                 strMsg = "処理日の入力がありません"
                             Case 8
@@ -354,13 +354,13 @@ Partial Public Class frmMT0401
 
         '出荷店舗番号の存在チェック
         If fncGetNM_MyTable(gdtbTENPO, CInt(txtOutTenpo.Text)) = "未登録" Then
-            strMsg = "出荷" & XmlTENPO & "番号の登録がありません"
+            strMsg = "出荷" & mXml画面定義.XmlTENPO & "番号の登録がありません"
             lngI = 3
         End If
         '入荷店舗番号の存在チェック
         If strMsg = "" Then
             If fncGetNM_MyTable(gdtbTENPO, CInt(txtInTenpo.Text)) = "未登録" Then
-                strMsg = "入荷" & XmlTENPO & "番号の登録がありません"
+                strMsg = "入荷" & mXml画面定義.XmlTENPO & "番号の登録がありません"
                 lngI = 4
             End If
         End If
@@ -368,7 +368,7 @@ Partial Public Class frmMT0401
         '担当者番号の存在チェック
         If strMsg = "" Then
             If fncGetNM_MyTable(gdtbTANTO, CInt(txtTanto.Text)) = "未登録" Then
-                strMsg = XmlTANTO & "番号の登録がありません"
+                strMsg = mXml画面定義.XmlTANTO & "番号の登録がありません"
                 lngI = 5
             End If
         End If
@@ -376,7 +376,7 @@ Partial Public Class frmMT0401
         If strMsg = "" Then
             '同じ店舗チェック( 出荷店舗 = 入荷店舗 )　エラーとする
             If txtOutTenpo.Text = txtInTenpo.Text Then
-                strMsg = "出荷" & XmlTENPO & "と入荷" & XmlTENPO & "が同じです。"
+                strMsg = "出荷" & mXml画面定義.XmlTENPO & "と入荷" & mXml画面定義.XmlTENPO & "が同じです。"
                 ' Focus goes to the store field the user can still edit: mode 1 locks the incoming
                 ' store in sub新規表入力, so the outgoing one gets focus; any other mode locks the
                 ' outgoing one.
@@ -420,9 +420,9 @@ Partial Public Class frmMT0401
 
                     Select Case lngI
                         Case 3      '出荷店舗
-                            strMsg = "出荷" & XmlTENPO & "番号の入力がありません"
+                            strMsg = "出荷" & mXml画面定義.XmlTENPO & "番号の入力がありません"
                         Case 4      '入荷店舗
-                            strMsg = "入荷" & XmlTENPO & "番号の入力がありません"
+                            strMsg = "入荷" & mXml画面定義.XmlTENPO & "番号の入力がありません"
                         Case 5      '担当者
                             Continue For
                         Case 7      '処理日付
@@ -790,10 +790,10 @@ Partial Public Class frmMT0401
         Select Case mrsMEISAI.ActiveCellKey
 
             Case "JAN"
-                cntFP.mcntFPstrMsg = XmlSYOHN & "コードを入力して下さい。 Homeｷｰ 又は ﾀﾞﾌﾞﾙｸﾘｯｸ で商品検索"
+                cntFP.mcntFPstrMsg = mXml画面定義.XmlSYOHN & "コードを入力して下さい。 Homeｷｰ 又は ﾀﾞﾌﾞﾙｸﾘｯｸ で商品検索"
 
             Case "BUMON"
-                cntFP.mcntFPstrMsg = XmlBUMON & "コードを入力して下さい"
+                cntFP.mcntFPstrMsg = mXml画面定義.XmlBUMON & "コードを入力して下さい"
 
             Case "KOSU"
                 cntFP.mcntFPstrMsg = "数量を入力して下さい"

@@ -106,6 +106,11 @@ Module modMT0401
     Public gintS_DateMode As Integer = 0
     '出入庫：履歴データ反映 (0:反映　1:未反映)
     Public gint出庫入庫Mode As Integer = 0
+    Public Enum 入出庫Mode
+        出庫処理Mode = 0
+        入庫処理Mode = 1
+        移動処理Mode = 2
+    End Enum
     '在庫連動
     Public gblnUseZAIKO As Boolean = False
     '項目表示順序
