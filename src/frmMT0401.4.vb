@@ -289,6 +289,11 @@ Partial Public Class frmMT0401
         With gobjIDOTZ
             .mintKaisya = gintIni会社
             .mstrPGMID = gstrPGMID
+            .mintTNMTNO = gintIni端末
+            If genmMode = 処理Mode.新規 Then     '新規は出荷店舗の印刷待ち全部、変更・削除は表示中の伝票
+                .mudtKey.intTENPO = fncCheck_CInt(txtOutTenpo.Text)
+                .mudtKey.intSEQ = 0
+            End If
         End With
         ' The call receives the division and the next value after it. With intKUBN 1 it gets 1 and
         ' 2.

@@ -113,7 +113,7 @@ Partial Public Class frmMT0401
 
                 If mrsMEISAI.ActiveCellKey = "BUMON" Then
                     intCol = 5  '検索追加 20130411
-                    lngCode = fnc検索ByMasterGet(intCol, strMsg_Code)
+                    lngCode = fnc検索ByMasterGet(intCol, Nothing)
 
                     ' Only a result above -1 is written to the cell.
                     If -1 < lngCode Then
@@ -198,7 +198,7 @@ Partial Public Class frmMT0401
         If (intMrsBMN And mintPosX1_mrsBUMON < mintMouseX And mintMouseX < mintPosX2_mrsBUMON) Then    '商品選択可能なセルかの確認_20130411
 
             intCol = 5
-            intRtn = fnc検索ByMasterGet(intCol, strMsg_Code)
+            intRtn = fnc検索ByMasterGet(intCol, Nothing)
 
             ' Only a result above -1 is written to the cell.
             If -1 < intRtn Then

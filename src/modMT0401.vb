@@ -313,7 +313,7 @@ Module modMT0401
                 ' Reset to 100 on each call, so the default is used when the system master gives
                 ' no positive line count.
                 gintMAX伝票行 = 100
-                If 0 < .mudtSYSTM(0).mintSIDENGYO Then
+                If 0 < .mudtSYSTM(0).mintIDDENGYO Then
                     gintMAX伝票行 = .mudtSYSTM(0).mintIDDENGYO
                 End If
             Else

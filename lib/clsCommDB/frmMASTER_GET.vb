@@ -1,0 +1,320 @@
+Option Explicit On
+
+Imports System.Data.OracleClient
+
+Namespace frmMASTER_GET
+
+    ''' <summary>
+    ''' マスタ選択画面。mintInMaster のマスタ（3 店舗, 5 部門, 8 仕入先, 14 担当者）のコードと名称を
+    ''' 会社 mintInKaisya について一覧し、選んだ行を mblnOutFlag / mlngOutCD / mstrOutNM に返す。
+    ''' 条件行（mblnInCond1_Flag, mblnInCond2_Flag）が設定されていれば From～To でコードを絞り込む。
+    ''' </summary>
+    Public Class mfrmMASTER_GET
+        Inherits System.Windows.Forms.Form
+
+        Public mcnnMate As OracleConnection
+        Public mobjCmn As clsCommDB.mclsCommDB
+
+        '入力
+        Public mintInMaster As Integer = 0
+        Public mintInKaisya As Integer = 0
+        Public mblnInCond1_Flag As Boolean = False
+        Public mstrInCond1_Name As String = ""
+        Public mlngInCond1_From As Long = 0
+        Public mlngInCond1_To As Long = 0
+        Public mblnInCond2_Flag As Boolean = False
+        Public mstrInCond2_Name As String = ""
+        Public mlngInCond2_From As Long = 0
+        Public mlngInCond2_To As Long = 0
+
+        'マスター項目表示ｿｰﾄ（0:コード順 1:名称順）
+        Public intDispSort_03 As Integer = 0
+        Public intDispSort_07 As Integer = 0
+        Public intDispSort_06 As Integer = 0
+        Public intDispSort_05 As Integer = 0
+        Public intDispSort_08 As Integer = 0
+        Public intDispSort_09 As Integer = 0
+        Public intDispSort_14 As Integer = 0
+        Public intDispSort_22 As Integer = 0
+        Public intDispSort_23 As Integer = 0
+        Public intDispSort_1308 As Integer = 0
+        Public intDispSort_1306 As Integer = 0
+        Public intDispSort_1303 As Integer = 0
+        Public intDispSort_10 As Integer = 0
+        Public intDispSort_04 As Integer = 0
+
+        '出力
+        Public mblnOutFlag As Boolean = False
+        Public mlngOutCD As Long = 0
+        Public mstrOutNM As String = ""
+
+        Private mpnlCond As Panel
+        Private mlblCond1 As Label
+        Private mtxtCond1_From As TextBox
+        Private mlblCond1_Kara As Label
+        Private mtxtCond1_To As TextBox
+        Private mlblCond2 As Label
+        Private mtxtCond2_From As TextBox
+        Private mlblCond2_Kara As Label
+        Private mtxtCond2_To As TextBox
+        Private mdgvList As DataGridView
+        Private mpnlButton As Panel
+        Private mbtnSelect As Button
+        Private mbtnCancel As Button
+        Private mdtbList As DataTable
+
+        Public Sub New()
+            Dim fntText As New Font("ＭＳ ゴシック", 12.0!, FontStyle.Regular, GraphicsUnit.Point, CType(128, Byte))
+            Dim fntLabel As New Font("MS UI Gothic", 11.25!, FontStyle.Regular, GraphicsUnit.Point, CType(128, Byte))
+
+            Me.Text = "マスタ検索"
+            Me.FormBorderStyle = FormBorderStyle.FixedDialog
+            Me.MaximizeBox = False
+            Me.MinimizeBox = False
+            Me.ShowInTaskbar = False
+            Me.KeyPreview = True
+            Me.StartPosition = FormStartPosition.CenterParent
+            Me.ClientSize = New Size(440, 440)
+            Me.Font = fntLabel
+
+            '条件行
+            mpnlCond = New Panel With {.Dock = DockStyle.Top, .Height = 64}
+            mlblCond1 = New Label With {.Location = New Point(8, 8), .Size = New Size(110, 24), .TextAlign = ContentAlignment.MiddleRight}
+            mtxtCond1_From = New TextBox With {.Location = New Point(124, 6), .Width = 110, .Font = fntText, .TextAlign = HorizontalAlignment.Right, .MaxLength = 13}
+            mlblCond1_Kara = New Label With {.Location = New Point(238, 8), .Size = New Size(28, 24), .Text = "～", .TextAlign = ContentAlignment.MiddleCenter}
+            mtxtCond1_To = New TextBox With {.Location = New Point(270, 6), .Width = 110, .Font = fntText, .TextAlign = HorizontalAlignment.Right, .MaxLength = 13}
+            mlblCond2 = New Label With {.Location = New Point(8, 36), .Size = New Size(110, 24), .TextAlign = ContentAlignment.MiddleRight}
+            mtxtCond2_From = New TextBox With {.Location = New Point(124, 34), .Width = 110, .Font = fntText, .TextAlign = HorizontalAlignment.Right, .MaxLength = 13}
+            mlblCond2_Kara = New Label With {.Location = New Point(238, 36), .Size = New Size(28, 24), .Text = "～", .TextAlign = ContentAlignment.MiddleCenter}
+            mtxtCond2_To = New TextBox With {.Location = New Point(270, 34), .Width = 110, .Font = fntText, .TextAlign = HorizontalAlignment.Right, .MaxLength = 13}
+            mpnlCond.Controls.AddRange(New Control() {mlblCond1, mtxtCond1_From, mlblCond1_Kara, mtxtCond1_To, _
+                                                      mlblCond2, mtxtCond2_From, mlblCond2_Kara, mtxtCond2_To})
+
+            '一覧
+            mdgvList = New DataGridView
+            With mdgvList
+                .Dock = DockStyle.Fill
+                .Font = fntText
+                .ReadOnly = True
+                .AllowUserToAddRows = False
+                .AllowUserToDeleteRows = False
+                .AllowUserToResizeRows = False
+                .MultiSelect = False
+                .SelectionMode = DataGridViewSelectionMode.FullRowSelect
+                .RowHeadersVisible = False
+                .AutoGenerateColumns = False
+                .StandardTab = True
+                .Columns.Add(New DataGridViewTextBoxColumn With {.Name = "CD", .DataPropertyName = "CD", .HeaderText = "コード", .Width = 110, _
+                                                                 .SortMode = DataGridViewColumnSortMode.NotSortable})
+                .Columns("CD").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                .Columns.Add(New DataGridViewTextBoxColumn With {.Name = "NM", .DataPropertyName = "NM", .HeaderText = "名称", _
+                                                                 .AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill, _
+                                                                 .SortMode = DataGridViewColumnSortMode.NotSortable})
+            End With
+
+            'ボタン
+            mpnlButton = New Panel With {.Dock = DockStyle.Bottom, .Height = 44}
+            mbtnSelect = New Button With {.Text = "選択(Enter)", .Size = New Size(120, 32), .Location = New Point(180, 6)}
+            mbtnCancel = New Button With {.Text = "終了(Esc)", .Size = New Size(120, 32), .Location = New Point(308, 6)}
+            mpnlButton.Controls.AddRange(New Control() {mbtnSelect, mbtnCancel})
+
+            Me.Controls.Add(mdgvList)
+            Me.Controls.Add(mpnlCond)
+            Me.Controls.Add(mpnlButton)
+
+            AddHandler mdgvList.CellDoubleClick, AddressOf mdgvList_CellDoubleClick
+            AddHandler mbtnSelect.Click, AddressOf mbtnSelect_Click
+            AddHandler mbtnCancel.Click, AddressOf mbtnCancel_Click
+            AddHandler mtxtCond1_From.TextChanged, AddressOf subCond_TextChanged
+            AddHandler mtxtCond1_To.TextChanged, AddressOf subCond_TextChanged
+            AddHandler mtxtCond2_From.TextChanged, AddressOf subCond_TextChanged
+            AddHandler mtxtCond2_To.TextChanged, AddressOf subCond_TextChanged
+        End Sub
+
+        ''' <summary>
+        ''' 表示されるたびに出力を初期化し、条件行と一覧を作り直す。
+        ''' </summary>
+        Protected Overrides Sub OnVisibleChanged(ByVal e As EventArgs)
+            MyBase.OnVisibleChanged(e)
+            If Not Me.Visible Then Exit Sub
+
+            mblnOutFlag = False
+            mlngOutCD = 0
+            mstrOutNM = ""
+
+            Me.Text = fncMasterName() & "検索"
+            mlblCond1.Text = mstrInCond1_Name
+            mtxtCond1_From.Text = mlngInCond1_From.ToString
+            mtxtCond1_To.Text = mlngInCond1_To.ToString
+            mlblCond2.Text = mstrInCond2_Name
+            mtxtCond2_From.Text = mlngInCond2_From.ToString
+            mtxtCond2_To.Text = mlngInCond2_To.ToString
+            mlblCond1.Visible = mblnInCond1_Flag
+            mtxtCond1_From.Visible = mblnInCond1_Flag
+            mlblCond1_Kara.Visible = mblnInCond1_Flag
+            mtxtCond1_To.Visible = mblnInCond1_Flag
+            mlblCond2.Visible = mblnInCond2_Flag
+            mtxtCond2_From.Visible = mblnInCond2_Flag
+            mlblCond2_Kara.Visible = mblnInCond2_Flag
+            mtxtCond2_To.Visible = mblnInCond2_Flag
+            If mblnInCond2_Flag Then
+                mpnlCond.Height = 64
+            Else
+                mpnlCond.Height = 36
+            End If
+            mpnlCond.Visible = mblnInCond1_Flag OrElse mblnInCond2_Flag
+
+            subList_Get()
+            mdgvList.Focus()
+        End Sub
+
+        Private Function fncMasterName() As String
+            Select Case mintInMaster
+                Case 3 : Return "店舗"
+                Case 5 : Return "部門"
+                Case 8 : Return "仕入先"
+                Case 14 : Return "担当者"
+            End Select
+            Return "マスタ"
+        End Function
+
+        Private Function fncTableName() As String
+            Select Case mintInMaster
+                Case 3 : Return "TENPO"
+                Case 5 : Return "BUMON"
+                Case 8 : Return "SIIRE"
+                Case 14 : Return "TANTO"
+            End Select
+            Return ""
+        End Function
+
+        Private Function fncDispSort() As Integer
+            Select Case mintInMaster
+                Case 3 : Return intDispSort_03
+                Case 5 : Return intDispSort_05
+                Case 8 : Return intDispSort_08
+                Case 14 : Return intDispSort_14
+            End Select
+            Return 0
+        End Function
+
+        ''' <summary>
+        ''' マスタを会社で読み、表示ｿｰﾄの順（0:コード 1:名称）に一覧へ入れる。
+        ''' </summary>
+        Private Sub subList_Get()
+            Dim strTable As String = fncTableName()
+            Dim strSQL As String = ""
+
+            mdtbList = New DataTable
+            If strTable <> "" Then
+                strSQL &= " SELECT CD, NM FROM " & strTable
+                strSQL &= " WHERE KAISYA = :KAISYA"
+                If fncDispSort() = 1 Then
+                    strSQL &= " ORDER BY NM, CD"
+                Else
+                    strSQL &= " ORDER BY CD"
+                End If
+                Try
+                    Dim cmd As New OracleCommand(strSQL, mcnnMate)
+                    cmd.Parameters.AddWithValue("KAISYA", mintInKaisya)
+                    Dim da As New OracleDataAdapter(cmd)
+                    da.Fill(mdtbList)
+                Catch ex As Exception
+                    If mobjCmn IsNot Nothing Then mobjCmn.psbログ出力ERR(mobjCmn.mstrPGMID, strSQL, ex)
+                End Try
+            End If
+
+            mdgvList.DataSource = mdtbList.DefaultView
+            subFilter()
+        End Sub
+
+        ''' <summary>
+        ''' 条件行の From～To でコードを絞り込む（空欄はその端を限らない）。
+        ''' </summary>
+        Private Sub subFilter()
+            Dim strFilter As String = ""
+
+            If mdtbList Is Nothing OrElse Not mdtbList.Columns.Contains("CD") Then Exit Sub
+            If mblnInCond1_Flag Then strFilter = fncRange(strFilter, mtxtCond1_From.Text, mtxtCond1_To.Text)
+            If mblnInCond2_Flag Then strFilter = fncRange(strFilter, mtxtCond2_From.Text, mtxtCond2_To.Text)
+            mdtbList.DefaultView.RowFilter = strFilter
+        End Sub
+
+        Private Function fncRange(ByVal strFilter As String, ByVal strFrom As String, ByVal strTo As String) As String
+            Dim lngValue As Long
+
+            If Long.TryParse(strFrom.Trim, lngValue) Then
+                If strFilter <> "" Then strFilter &= " AND "
+                strFilter &= "CD >= " & lngValue.ToString
+            End If
+            If Long.TryParse(strTo.Trim, lngValue) Then
+                If strFilter <> "" Then strFilter &= " AND "
+                strFilter &= "CD <= " & lngValue.ToString
+            End If
+            Return strFilter
+        End Function
+
+        Private Sub subCond_TextChanged(ByVal sender As Object, ByVal e As EventArgs)
+            subFilter()
+        End Sub
+
+        ''' <summary>
+        ''' 現在行を選択結果にして閉じる（行がなければ何もしない）。
+        ''' </summary>
+        Private Sub subSelect()
+            If mdgvList.CurrentRow Is Nothing Then Exit Sub
+            Dim drv As DataRowView = CType(mdgvList.CurrentRow.DataBoundItem, DataRowView)
+            If drv Is Nothing Then Exit Sub
+
+            mlngOutCD = CLng(drv.Item("CD"))
+            mstrOutNM = drv.Item("NM").ToString
+            mblnOutFlag = True
+            Me.DialogResult = DialogResult.OK
+            Me.Close()
+        End Sub
+
+        Private Sub subCancel()
+            mblnOutFlag = False
+            Me.DialogResult = DialogResult.Cancel
+            Me.Close()
+        End Sub
+
+        Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
+            Select Case keyData
+                Case Keys.Escape, Keys.F1
+                    subCancel()
+                    Return True
+                Case Keys.Enter
+                    If Me.ActiveControl Is mtxtCond1_From Then
+                        mtxtCond1_To.Focus()
+                    ElseIf Me.ActiveControl Is mtxtCond1_To AndAlso mblnInCond2_Flag Then
+                        mtxtCond2_From.Focus()
+                    ElseIf Me.ActiveControl Is mtxtCond2_From Then
+                        mtxtCond2_To.Focus()
+                    ElseIf Me.ActiveControl Is mtxtCond1_To OrElse Me.ActiveControl Is mtxtCond2_To Then
+                        mdgvList.Focus()
+                    ElseIf Me.ActiveControl Is mbtnCancel Then
+                        subCancel()
+                    Else
+                        subSelect()
+                    End If
+                    Return True
+            End Select
+            Return MyBase.ProcessCmdKey(msg, keyData)
+        End Function
+
+        Private Sub mdgvList_CellDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
+            If e.RowIndex >= 0 Then subSelect()
+        End Sub
+
+        Private Sub mbtnSelect_Click(ByVal sender As Object, ByVal e As EventArgs)
+            subSelect()
+        End Sub
+
+        Private Sub mbtnCancel_Click(ByVal sender As Object, ByVal e As EventArgs)
+            subCancel()
+        End Sub
+
+    End Class
+
+End Namespace

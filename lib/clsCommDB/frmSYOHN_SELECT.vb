@@ -1,0 +1,235 @@
+Option Explicit On
+
+Imports System.Data.OracleClient
+
+Namespace frmSYOHN_SELECT
+
+    ''' <summary>
+    ''' 商品検索画面。会社 mintInKaisya・店舗 mintInTENPO の商品を名称またはコードの一部で探し、
+    ''' 選んだ商品を mudtOutSYOHN に返す（mblnOutFlag = True）。
+    ''' 店舗は mintSyohnTenpoLock で決まる（0:自店舗 1:本部(店舗0)のみ 2:自店舗＋自店舗にない本部の商品）。
+    ''' </summary>
+    Public Class mFrmSYOHN_SELECT
+        Inherits System.Windows.Forms.Form
+
+        Public Structure udtSYOHN
+            Public lngCD As Long
+            Public strNM As String
+        End Structure
+
+        Public CommDB As clsCommDB.mclsCommDB
+
+        '入力
+        Public mintInKaisya As Integer = 0
+        Public mintInTENPO As Integer = 0
+        Public mblnMultiSelect As Boolean = False
+        Public mbln初期表示 As Boolean = False
+        Public mblnTaxMode As Boolean = False
+        Public mintSyohnTenpoLock As Integer = 0
+
+        '出力
+        Public mblnOutFlag As Boolean = False
+        Public mudtOutSYOHN() As udtSYOHN
+
+        Private mtxtKey As TextBox
+        Private mbtnFind As Button
+        Private mdgvList As DataGridView
+        Private mbtnSelect As Button
+        Private mbtnCancel As Button
+
+        Public Sub New()
+            Dim fntText As New Font("ＭＳ ゴシック", 12.0!, FontStyle.Regular, GraphicsUnit.Point, CType(128, Byte))
+            Dim fntLabel As New Font("MS UI Gothic", 11.25!, FontStyle.Regular, GraphicsUnit.Point, CType(128, Byte))
+
+            ReDim mudtOutSYOHN(0)
+
+            Me.Text = "商品検索"
+            Me.FormBorderStyle = FormBorderStyle.FixedDialog
+            Me.MaximizeBox = False
+            Me.MinimizeBox = False
+            Me.ShowInTaskbar = False
+            Me.KeyPreview = True
+            Me.StartPosition = FormStartPosition.CenterParent
+            Me.ClientSize = New Size(640, 480)
+            Me.Font = fntLabel
+
+            Dim pnlKey As New Panel With {.Dock = DockStyle.Top, .Height = 40}
+            Dim lblKey As New Label With {.Text = "商品名・コード:", .Location = New Point(8, 10), .AutoSize = True}
+            mtxtKey = New TextBox With {.Location = New Point(130, 7), .Width = 360, .Font = fntText, .MaxLength = 40}
+            mbtnFind = New Button With {.Text = "検索", .Location = New Point(500, 5), .Size = New Size(90, 30)}
+            pnlKey.Controls.AddRange(New Control() {lblKey, mtxtKey, mbtnFind})
+
+            mdgvList = New DataGridView
+            With mdgvList
+                .Dock = DockStyle.Fill
+                .Font = fntText
+                .ReadOnly = True
+                .AllowUserToAddRows = False
+                .AllowUserToDeleteRows = False
+                .AllowUserToResizeRows = False
+                .SelectionMode = DataGridViewSelectionMode.FullRowSelect
+                .RowHeadersVisible = False
+                .AutoGenerateColumns = False
+                .StandardTab = True
+                .Columns.Add(New DataGridViewTextBoxColumn With {.Name = "CD", .DataPropertyName = "CD", .HeaderText = "商品コード", .Width = 150})
+                .Columns("CD").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                .Columns.Add(New DataGridViewTextBoxColumn With {.Name = "NM", .DataPropertyName = "NM", .HeaderText = "商品名", _
+                                                                 .AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill})
+                .Columns.Add(New DataGridViewTextBoxColumn With {.Name = "BAIKA", .DataPropertyName = "BAIKA", .Width = 110})
+                .Columns("BAIKA").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                .Columns("BAIKA").DefaultCellStyle.Format = "#,##0"
+            End With
+
+            Dim pnlButton As New Panel With {.Dock = DockStyle.Bottom, .Height = 44}
+            mbtnSelect = New Button With {.Text = "選択(Enter)", .Size = New Size(120, 32), .Location = New Point(380, 6)}
+            mbtnCancel = New Button With {.Text = "終了(Esc)", .Size = New Size(120, 32), .Location = New Point(508, 6)}
+            pnlButton.Controls.AddRange(New Control() {mbtnSelect, mbtnCancel})
+
+            Me.Controls.Add(mdgvList)
+            Me.Controls.Add(pnlKey)
+            Me.Controls.Add(pnlButton)
+
+            AddHandler mbtnFind.Click, AddressOf mbtnFind_Click
+            AddHandler mbtnSelect.Click, AddressOf mbtnSelect_Click
+            AddHandler mbtnCancel.Click, AddressOf mbtnCancel_Click
+            AddHandler mdgvList.CellDoubleClick, AddressOf mdgvList_CellDoubleClick
+        End Sub
+
+        Protected Overrides Sub OnVisibleChanged(ByVal e As EventArgs)
+            MyBase.OnVisibleChanged(e)
+            If Not Me.Visible Then Exit Sub
+
+            mblnOutFlag = False
+            ReDim mudtOutSYOHN(0)
+            mdgvList.MultiSelect = mblnMultiSelect
+            If mblnTaxMode Then
+                mdgvList.Columns("BAIKA").HeaderText = "売価(税込)"
+            Else
+                mdgvList.Columns("BAIKA").HeaderText = "売価(税抜)"
+            End If
+            mdgvList.DataSource = Nothing
+            If mbln初期表示 Then subList_Get()
+            mtxtKey.Focus()
+        End Sub
+
+        ''' <summary>
+        ''' 入力された文字を名称またはコードに含む商品を一覧する（空欄なら全件）。
+        ''' </summary>
+        Private Sub subList_Get()
+            Dim strSQL As String = ""
+            Dim dtb As New DataTable
+            Dim cmd As New OracleCommand
+
+            strSQL &= " SELECT A.CD, A.NM"
+            If mblnTaxMode Then
+                strSQL &= " ,A.UKINS AS BAIKA"
+            Else
+                strSQL &= " ,A.UKIN AS BAIKA"
+            End If
+            strSQL &= " FROM SYOHN A"
+            strSQL &= " WHERE A.KAISYA = :KAISYA"
+            cmd.Parameters.AddWithValue("KAISYA", mintInKaisya)
+            Select Case mintSyohnTenpoLock
+                Case 1
+                    strSQL &= " AND A.TENPO = 0"
+                Case 2
+                    strSQL &= " AND (A.TENPO = :TENPO"
+                    strSQL &= "  OR (A.TENPO = 0 AND NOT EXISTS (SELECT B.CD FROM SYOHN B"
+                    strSQL &= "      WHERE B.KAISYA = A.KAISYA AND B.TENPO = :TENPO2 AND B.CD = A.CD)))"
+                    cmd.Parameters.AddWithValue("TENPO", mintInTENPO)
+                    cmd.Parameters.AddWithValue("TENPO2", mintInTENPO)
+                Case Else
+                    strSQL &= " AND A.TENPO = :TENPO"
+                    cmd.Parameters.AddWithValue("TENPO", mintInTENPO)
+            End Select
+            strSQL &= " AND A.DELDATE = 0"
+            If mtxtKey.Text.Trim <> "" Then
+                strSQL &= " AND (A.NM LIKE :KEY OR CAST(A.CD AS VARCHAR(20)) LIKE :KEY2)"
+                cmd.Parameters.AddWithValue("KEY", "%" & mtxtKey.Text.Trim & "%")
+                cmd.Parameters.AddWithValue("KEY2", "%" & mtxtKey.Text.Trim & "%")
+            End If
+            strSQL &= " ORDER BY A.CD"
+
+            Try
+                cmd.CommandText = strSQL
+                cmd.Connection = CommDB.mcnnMate
+                Dim da As New OracleDataAdapter(cmd)
+                da.Fill(dtb)
+            Catch ex As Exception
+                If CommDB IsNot Nothing Then CommDB.psbログ出力ERR(CommDB.mstrPGMID, strSQL, ex)
+            End Try
+
+            mdgvList.DataSource = dtb
+        End Sub
+
+        ''' <summary>
+        ''' 選択行（複数選択でなければ現在行）を mudtOutSYOHN に入れて閉じる。
+        ''' </summary>
+        Private Sub subSelect()
+            Dim lstRow As New List(Of DataGridViewRow)
+
+            If mblnMultiSelect Then
+                For Each dgr As DataGridViewRow In mdgvList.SelectedRows
+                    lstRow.Add(dgr)
+                Next
+                lstRow.Sort(Function(a, b) a.Index.CompareTo(b.Index))
+            ElseIf mdgvList.CurrentRow IsNot Nothing Then
+                lstRow.Add(mdgvList.CurrentRow)
+            End If
+            If lstRow.Count = 0 Then Exit Sub
+
+            ReDim mudtOutSYOHN(lstRow.Count - 1)
+            For intI As Integer = 0 To lstRow.Count - 1
+                mudtOutSYOHN(intI).lngCD = CLng(lstRow(intI).Cells("CD").Value)
+                mudtOutSYOHN(intI).strNM = lstRow(intI).Cells("NM").Value.ToString
+            Next
+            mblnOutFlag = True
+            Me.DialogResult = DialogResult.OK
+            Me.Close()
+        End Sub
+
+        Private Sub subCancel()
+            mblnOutFlag = False
+            Me.DialogResult = DialogResult.Cancel
+            Me.Close()
+        End Sub
+
+        Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
+            Select Case keyData
+                Case Keys.Escape, Keys.F1
+                    subCancel()
+                    Return True
+                Case Keys.Enter
+                    If Me.ActiveControl Is mtxtKey OrElse Me.ActiveControl Is mbtnFind Then
+                        subList_Get()
+                        If mdgvList.Rows.Count > 0 Then mdgvList.Focus()
+                    ElseIf Me.ActiveControl Is mbtnCancel Then
+                        subCancel()
+                    Else
+                        subSelect()
+                    End If
+                    Return True
+            End Select
+            Return MyBase.ProcessCmdKey(msg, keyData)
+        End Function
+
+        Private Sub mbtnFind_Click(ByVal sender As Object, ByVal e As EventArgs)
+            subList_Get()
+            mdgvList.Focus()
+        End Sub
+
+        Private Sub mbtnSelect_Click(ByVal sender As Object, ByVal e As EventArgs)
+            subSelect()
+        End Sub
+
+        Private Sub mbtnCancel_Click(ByVal sender As Object, ByVal e As EventArgs)
+            subCancel()
+        End Sub
+
+        Private Sub mdgvList_CellDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
+            If e.RowIndex >= 0 Then subSelect()
+        End Sub
+
+    End Class
+
+End Namespace

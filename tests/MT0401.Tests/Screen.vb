@@ -1,0 +1,117 @@
+Imports System.Reflection
+Imports System.Data.OracleClient
+Imports Xunit
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Opens the entry window as My.Application does and works it as a user does: keys go through the
+''' form's and controls' own key handlers, and modal dialogs are answered from a timer that runs
+''' inside their message loops (unanswered ones are closed, so no test can hang on one).
+''' </summary>
+Friend NotInheritable Class Screen
+    Implements IDisposable
+
+    Public ReadOnly Form As frmMT0401
+    Public ReadOnly Messages As New List(Of String)
+    Private ReadOnly mAnswers As New Queue(Of Func(Of Form, Boolean))
+    Private ReadOnly mSeen As New HashSet(Of Form)
+    Private WithEvents mTimer As New Timer With {.Interval = 40}
+
+    Public Sub New()
+        mTimer.Start()
+        Form = New frmMT0401()
+        Form.Show()
+        Pump()
+    End Sub
+
+    ''' <summary>Answers the next modal dialogs, in order; each answer acts on the dialog's form.</summary>
+    Public Sub Answer(ParamArray answers() As Func(Of Form, Boolean))
+        For Each a In answers
+            mAnswers.Enqueue(a)
+        Next
+    End Sub
+
+    ''' <summary>An answer for a message box: presses its button that gives the result.</summary>
+    Public Shared Function Reply(ByVal result As DialogResult) As Func(Of Form, Boolean)
+        Return Function(f)
+                   For Each b As Button In CType(Field(f, "buttons"), Button())
+                       If b IsNot Nothing AndAlso b.DialogResult = result Then b.PerformClick() : Return True
+                   Next
+                   Return False
+               End Function
+    End Function
+
+    ''' <summary>An answer for a dialog of the program: the action works on its controls.</summary>
+    Public Shared Function Dialog(Of T As Form)(ByVal action As Action(Of T)) As Func(Of Form, Boolean)
+        Return Function(f)
+                   action(CType(f, T))
+                   Return True
+               End Function
+    End Function
+
+    Private Sub mTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles mTimer.Tick
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+            If f Is Form OrElse Not f.Visible OrElse Not f.Modal OrElse mSeen.Contains(f) Then Continue For
+            mSeen.Add(f)
+            Dim strText As Object = Field(f, "msgbox_text")
+            If strText IsNot Nothing Then Messages.Add(strText.ToString)
+            If mAnswers.Count > 0 Then
+                mAnswers.Dequeue()(f)
+            ElseIf strText IsNot Nothing Then
+                Reply(DialogResult.OK)(f)
+            Else
+                f.Close()
+            End If
+        Next
+    End Sub
+
+    Private Shared Function Field(ByVal obj As Object, ByVal strName As String) As Object
+        Dim fi As FieldInfo = obj.GetType.GetField(strName, BindingFlags.NonPublic Or BindingFlags.Instance)
+        Return If(fi Is Nothing, Nothing, fi.GetValue(obj))
+    End Function
+
+    ''' <summary>Lets the form handle what is queued (Shown, focus moves, repaints).</summary>
+    Public Shared Sub Pump()
+        For i As Integer = 1 To 5
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Next
+    End Sub
+
+    ''' <summary>A key pressed on a control: its KeyDown handlers run as for a real key.</summary>
+    Public Sub Press(ByVal ctrl As Control, ByVal key As Keys)
+        If ctrl IsNot Form Then ctrl.Focus()
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance) _
+            .Invoke(ctrl, New Object() {New KeyEventArgs(key)})
+        Pump()
+    End Sub
+
+    ''' <summary>A function key (1-24) pressed on the key panel, as frmMT0401_KeyDown passes it on.</summary>
+    Public Sub FKey(ByVal intKey As Integer)
+        Form.CntFP.cntFkey_Down_Chk(intKey)
+        Pump()
+    End Sub
+
+    ''' <summary>Text typed into a field and the field left, so its checks and Validated run.</summary>
+    Public Sub Type(ByVal ctrl As Control, ByVal strText As String)
+        ctrl.Focus()
+        ctrl.Text = strText
+        Form.ValidateChildren()
+        Pump()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Not Form.IsDisposed Then Form.Close()
+        Pump()
+        mTimer.Stop()
+        mTimer.Dispose()
+    End Sub
+
+    ''' <summary>A value from the database, read through the program's own connection.</summary>
+    Public Shared Function Scalar(ByVal strSQL As String) As Object
+        If gobjCommDB.mcnnMate.State = ConnectionState.Closed Then gobjCommDB.mcnnMate.Open()
+        Dim cmd As New OracleCommand(strSQL, gobjCommDB.mcnnMate)
+        Return cmd.ExecuteScalar()
+    End Function
+End Class
