@@ -20,7 +20,7 @@ Namespace Global.FrmPassWard
             Me.MinimizeBox = False
             Me.ControlBox = False
             Me.ShowInTaskbar = False
-            Me.StartPosition = FormStartPosition.CenterParent
+            Me.StartPosition = FormStartPosition.CenterScreen
             Me.ClientSize = New Size(300, 110)
             Me.Font = New Font("MS UI Gothic", 11.25!, FontStyle.Regular, GraphicsUnit.Point, CType(128, Byte))
 

@@ -166,6 +166,7 @@ Namespace cntFkeyPanel
 
         Protected Overrides Sub OnLayout(ByVal e As LayoutEventArgs)
             Dim intI As Integer
+            Dim intX As Integer
             Dim intW As Integer
             Dim intTop As Integer = 28
 
@@ -175,11 +176,12 @@ Namespace cntFkeyPanel
             mlblMsg.SetBounds(4, 2, Me.Width - 212, 24)
             mpbrBar.SetBounds(Me.Width - 204, 4, 200, 20)
 
-            ' 4 キーごとに少し間を空ける
-            intW = (Me.Width - 8 - 11 * 2 - 2 * 12) \ 12
+            ' 12 等分し、4 キーごとに少し間を空ける
+            intW = Me.Width - 8 - 2 * 12
             For intI = 0 To 11
-                mbtnKey(intI).SetBounds(4 + intI * (intW + 2) + (intI \ 4) * 12, intTop, _
-                                        intW, Math.Max(Me.Height - intTop - 4, 20))
+                intX = 4 + (intI * intW) \ 12 + (intI \ 4) * 12
+                mbtnKey(intI).SetBounds(intX, intTop, ((intI + 1) * intW) \ 12 - (intI * intW) \ 12 - 2, _
+                                        Math.Max(Me.Height - intTop - 8, 20))
             Next
         End Sub
     End Class

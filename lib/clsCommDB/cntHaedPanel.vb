@@ -60,7 +60,7 @@ Namespace cntHaedPanel
 
         Protected Overrides Sub OnLayout(ByVal e As LayoutEventArgs)
             Dim intI As Integer
-            Dim intX As Integer = 4
+            Dim intX As Integer
             Dim intY As Integer
 
             MyBase.OnLayout(e)
@@ -72,6 +72,11 @@ Namespace cntHaedPanel
             intY = Me.Height - 24
             mlblName(0).SetBounds(4, 22, Me.Width - 8, Math.Max(intY - 22, 20))
 
+            ' 下段は右寄せ（左下は画面側がプリンター名等に使う）
+            intX = Me.Width - 4
+            For intI = 3 To 9
+                intX -= mintWidth(intI)
+            Next
             For intI = 3 To 9
                 mlblName(intI).SetBounds(intX, intY, mintWidth(intI), 20)
                 intX += mintWidth(intI)

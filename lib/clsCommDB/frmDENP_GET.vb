@@ -58,7 +58,7 @@ Namespace frmDENP_GET
             Me.MinimizeBox = False
             Me.ShowInTaskbar = False
             Me.KeyPreview = True
-            Me.StartPosition = FormStartPosition.CenterParent
+            Me.StartPosition = FormStartPosition.CenterScreen
             Me.ClientSize = New Size(1110, 480)
             Me.Font = fntLabel
 

@@ -98,7 +98,7 @@ Namespace DataDynamics.ActiveReports.Viewer
         Private WithEvents mtlsStrip As New ToolStrip
         Private WithEvents mtbrToolbar As New ARToolbar.Toolbar
         Private WithEvents mcolTools As ToolsCollectionEvents
-        Private mpnlScroll As New Panel
+        Private WithEvents mpnlScroll As New Panel
         Private WithEvents mcnvPages As New PageCanvas
         Private mrvwReportViewer As ReportViewer
         Private mtocTable As New TableOfContents
@@ -258,7 +258,7 @@ Namespace DataDynamics.ActiveReports.Viewer
                 rct.Offset(intShift, 0)
                 mlstRects(i) = rct
             Next
-            mcnvPages.Size = New Size(Math.Max(intW + intShift, mpnlScroll.ClientSize.Width), Math.Max(intH, mpnlScroll.ClientSize.Height))
+            mcnvPages.Size = New Size(intW + intShift, intH)
             mcnvPages.Invalidate()
         End Sub
 
@@ -276,9 +276,8 @@ Namespace DataDynamics.ActiveReports.Viewer
             mpnlScroll.AutoScrollPosition = New Point(-mpnlScroll.AutoScrollPosition.X, mlstRects(intPage).Top - cintGap)
         End Sub
 
-        Protected Overrides Sub OnResize(ByVal e As EventArgs)
-            MyBase.OnResize(e)
-            If mpnlScroll IsNot Nothing Then subLayoutPages()
+        Private Sub mpnlScroll_ClientSizeChanged(ByVal sender As Object, ByVal e As EventArgs) Handles mpnlScroll.ClientSizeChanged
+            subLayoutPages()
         End Sub
 
         Private Sub mcnvPages_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles mcnvPages.Paint

@@ -40,8 +40,14 @@ Namespace GrapeCity.Win.ElTabelle
         Private mblnInEnter As Boolean              ' EnterEdit is being raised
         Private mblnMovedInEnter As Boolean
         Private mblnBusy As Boolean                 ' the sheet moves the focus itself
+        Private mblnDoubleClick As Boolean          ' a second press waits for its release
 
         Private WithEvents mpnlHead As Panel
+        Private mpnlBody As Panel
+        Private WithEvents mvsb As VScrollBar
+        Private menmScrollBars As ScrollBars = ScrollBars.Vertical
+        Private mintTop As Integer                  ' first record shown
+        Private mblnScrolling As Boolean            ' the sheet sets its scroll bar itself
         Friend WithEvents mdgv As SheetGrid
         Friend WithEvents mtxt As SheetEditor
 
@@ -54,7 +60,13 @@ Namespace GrapeCity.Win.ElTabelle
             mtxt = New SheetEditor(Me)
             mtxt.Visible = False
             mdgv.Controls.Add(mtxt)
-            Me.Controls.Add(mdgv)
+            mvsb = New VScrollBar
+            mvsb.Dock = DockStyle.Right
+            mpnlBody = New Panel
+            mpnlBody.Dock = DockStyle.Fill
+            mpnlBody.Controls.Add(mdgv)
+            mpnlBody.Controls.Add(mvsb)
+            Me.Controls.Add(mpnlBody)
             Me.Controls.Add(mpnlHead)
         End Sub
 
@@ -116,10 +128,11 @@ Namespace GrapeCity.Win.ElTabelle
 
         Public Property ScrollBars() As ScrollBars
             Get
-                Return mdgv.ScrollBars
+                Return menmScrollBars
             End Get
             Set(ByVal value As ScrollBars)
-                mdgv.ScrollBars = value
+                menmScrollBars = value
+                mvsb.Visible = (value = ScrollBars.Vertical OrElse value = ScrollBars.Both)
             End Set
         End Property
 
@@ -153,6 +166,7 @@ Namespace GrapeCity.Win.ElTabelle
                 Do While mlstRows.Count < value
                     subInsertRecord(mlstRows.Count)
                 Loop
+                subApplyTop()
             End Set
         End Property
 
@@ -215,7 +229,6 @@ Namespace GrapeCity.Win.ElTabelle
         End Sub
 
         Public Sub EndInit() Implements ISupportInitialize.EndInit
-            subLayout()
         End Sub
 
         ''' <summary>Every record back to the template's values, captions and colours.</summary>
@@ -241,15 +254,19 @@ Namespace GrapeCity.Win.ElTabelle
                 Case MKeyAction.InsertRow
                     ' Only when the user may add records; the new record takes the active place.
                     If AllowUserToAddMRows AndAlso mintActRow >= 0 Then
+                        Dim intAt As Integer = mintActRow
                         subEndEdit(True)
-                        subInsertRecord(mintActRow)
-                        mintActCell = fncFirstCell(mintActRow)
+                        subInsertRecord(intAt)
+                        subSetActive(intAt, fncFirstCell(intAt))
                         RaiseEvent MRowInserted(Me, New MRowInsertedEventArgs)
                         subBeginEdit()
                     End If
 
                 Case MKeyAction.EnterCell
-                    If mblnEditing Then
+                    ' With no active cell yet, the first record's first cell becomes active.
+                    If mintActRow < 0 Then
+                        subArrive()
+                    ElseIf mblnEditing Then
                         subResumeEdit()
                     Else
                         subBeginEdit()
@@ -264,7 +281,7 @@ Namespace GrapeCity.Win.ElTabelle
                     End If
 
                 Case MKeyAction.FirstCell
-                    If mlstRows.Count > 0 Then
+                    If mlstRows.Count > 0 AndAlso fncFirstCell(0) >= 0 Then
                         subSetActive(0, fncFirstCell(0))
                         If fncHasFocus() Then subBeginEdit()
                     End If
@@ -292,6 +309,8 @@ Namespace GrapeCity.Win.ElTabelle
             For intI As Integer = 1 To intCount
                 subInsertRecord(mlstRows.Count)
             Next
+            mintTop = 0
+            subApplyTop()
             mpnlHead.Invalidate()
         End Sub
 
@@ -326,7 +345,7 @@ Namespace GrapeCity.Win.ElTabelle
                     Case Else
                         objDC.Style.Alignment = DataGridViewContentAlignment.MiddleLeft
                 End Select
-                objDC.Value = objC.Text
+                objDC.Value = objC.mobjTemplate.fncFormat(objC.mobjValue)
             Next
             If mintActRow >= intMRow Then mintActRow += 1
         End Sub
@@ -425,13 +444,58 @@ Namespace GrapeCity.Win.ElTabelle
             Next
         End Sub
 
-        ''' <summary>Scrolls so that the whole of the active record shows: the grid's current cell
-        ''' goes to the record's last row, then to the active cell's row.</summary>
+        ''' <summary>Records shown at once in the grid.</summary>
+        Private Function fncShownRecords() As Integer
+            Return Math.Max(1, mdgv.ClientSize.Height \ (mobjTemplate.mintRowHeight * mobjTemplate.mintRows))
+        End Function
+
+        ''' <summary>Scrolls so that the whole of record intMRow shows.</summary>
         Private Sub subScrollTo(ByVal intMRow As Integer)
-            Dim objT As TemplateCell = mobjTemplate.mlstCells(mintActCell)
-            Dim intTop As Integer = intMRow * mobjTemplate.mintRows
-            mdgv.CurrentCell = mdgv.Rows(intTop + mobjTemplate.mintRows - 1).Cells(objT.Column + 1)
-            mdgv.CurrentCell = mdgv.Rows(intTop + objT.Row).Cells(objT.Column + 1)
+            If intMRow < mintTop Then
+                mintTop = intMRow
+            ElseIf intMRow >= mintTop + fncShownRecords() Then
+                mintTop = intMRow - fncShownRecords() + 1
+            End If
+            subApplyTop()
+        End Sub
+
+        ''' <summary>The sheet scrolls by itself: the rows of the records above mintTop are hidden,
+        ''' and the scroll bar beside the grid moves mintTop.</summary>
+        Private Sub subApplyTop()
+            If mobjTemplate Is Nothing Then Return
+            Dim intShown As Integer = fncShownRecords()
+            If mintTop > mlstRows.Count - intShown Then mintTop = mlstRows.Count - intShown
+            If mintTop < 0 Then mintTop = 0
+            mdgv.CurrentCell = Nothing
+            For intI As Integer = 0 To mdgv.Rows.Count - 1
+                Dim blnShow As Boolean = (intI \ mobjTemplate.mintRows >= mintTop)
+                If mdgv.Rows(intI).Visible <> blnShow Then mdgv.Rows(intI).Visible = blnShow
+            Next
+            mblnScrolling = True
+            mvsb.Minimum = 0
+            mvsb.Maximum = Math.Max(0, mlstRows.Count - 1)
+            mvsb.LargeChange = intShown
+            mvsb.Enabled = mlstRows.Count > intShown
+            mvsb.Value = Math.Min(mintTop, mvsb.Maximum)
+            mblnScrolling = False
+            If mblnEditing Then subPlaceEditor()
+        End Sub
+
+        Private Sub mvsb_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles mvsb.ValueChanged
+            If mblnScrolling OrElse mvsb.Value = mintTop Then Return
+            mintTop = mvsb.Value
+            subApplyTop()
+        End Sub
+
+        Private Sub mdgv_SizeChanged(ByVal sender As Object, ByVal e As EventArgs) Handles mdgv.SizeChanged
+            subApplyTop()
+        End Sub
+
+        ''' <summary>The mouse wheel scrolls one record a notch (taken by the focused inner control only,
+        ''' as Mono gives it to the control under the pointer as well).</summary>
+        Friend Sub subWheel(ByVal e As MouseEventArgs)
+            mintTop -= Math.Sign(e.Delta)
+            subApplyTop()
         End Sub
 
         ''' <summary>Puts the editor over the active cell.</summary>
@@ -439,11 +503,12 @@ Namespace GrapeCity.Win.ElTabelle
             If mintActRow < 0 Then Return
             Dim objT As TemplateCell = mobjTemplate.mlstCells(mintActCell)
             Dim objRect As Rectangle = mdgv.GetCellDisplayRectangle(objT.Column + 1, mintActRow * mobjTemplate.mintRows + objT.Row, False)
+            If objRect.Height = 0 Then
+                ' Scrolled out of sight: the editor keeps the focus where it cannot be seen.
+                mtxt.Top = -100
+                Return
+            End If
             mtxt.Bounds = New Rectangle(objRect.X + 1, objRect.Y + 3, Math.Max(1, objRect.Width - 3), Math.Max(1, objRect.Height - 5))
-        End Sub
-
-        Private Sub mdgv_Scroll(ByVal sender As Object, ByVal e As ScrollEventArgs) Handles mdgv.Scroll
-            If mblnEditing Then subPlaceEditor()
         End Sub
 
 #End Region
@@ -550,11 +615,7 @@ Namespace GrapeCity.Win.ElTabelle
             If blnTake Then subCommitEdit()
             mblnEditing = False
             If mtxt.Visible Then
-                If mtxt.Focused Then
-                    mblnBusy = True
-                    subFocus(mdgv)
-                    mblnBusy = False
-                End If
+                If mtxt.Focused Then subFocus(mdgv)
                 mtxt.Visible = False
             End If
         End Sub
@@ -574,11 +635,7 @@ Namespace GrapeCity.Win.ElTabelle
                 subBeginEdit()
                 Return
             End If
-            If mtxt.CanFocus AndAlso Not mtxt.Focused Then
-                mblnBusy = True
-                subFocus(mtxt)
-                mblnBusy = False
-            End If
+            If mtxt.CanFocus AndAlso Not mtxt.Focused Then subFocus(mtxt)
             mtxt.SelectAll()
         End Sub
 
@@ -692,6 +749,7 @@ Namespace GrapeCity.Win.ElTabelle
         ''' then the arrows and Space. A handled key goes no further.</summary>
         Friend Sub subKeyDown(ByVal e As KeyEventArgs, ByVal blnEditor As Boolean)
             Me.OnKeyDown(e)
+            subFocusBack()
             If e.Handled Then
                 e.SuppressKeyPress = True
                 Return
@@ -727,12 +785,27 @@ Namespace GrapeCity.Win.ElTabelle
             Return True
         End Function
 
+        ''' <summary>DoubleClick comes when the button of the second press is let go, as in Windows,
+        ''' so that a dialog it opens does not start under a held button.</summary>
+        Friend Sub subMouseUp()
+            If Not mblnDoubleClick Then Return
+            mblnDoubleClick = False
+            Me.OnDoubleClick(EventArgs.Empty)
+            subFocusBack()
+        End Sub
+
+        ''' <summary>After a handler's dialog has closed, the focus comes back to the sheet when the
+        ''' form still has it as its active control (Mono leaves it nowhere on some closes).</summary>
+        Private Sub subFocusBack()
+            If Not ContainsFocus AndAlso fncHasFocus() Then subArrive()
+        End Sub
+
         ''' <summary>A press in the grid at (intX, intY) of the grid: MouseDown with X from the
         ''' sheet's left edge, DoubleClick on a second press, else the cursor to the cell.</summary>
         Friend Sub subMouseDown(ByVal e As MouseEventArgs, ByVal intX As Integer, ByVal intY As Integer, ByVal blnEditor As Boolean)
-            Me.OnMouseDown(New MouseEventArgs(e.Button, e.Clicks, intX + mdgv.Left, intY + mdgv.Top, e.Delta))
+            Me.OnMouseDown(New MouseEventArgs(e.Button, e.Clicks, intX + mpnlBody.Left, intY + mpnlBody.Top, e.Delta))
             If e.Clicks >= 2 Then
-                Me.OnDoubleClick(EventArgs.Empty)
+                mblnDoubleClick = True
                 Return
             End If
             If blnEditor OrElse e.Button <> MouseButtons.Left Then Return
@@ -790,6 +863,7 @@ Namespace GrapeCity.Win.ElTabelle
             EditMode = DataGridViewEditMode.EditProgrammatically
             StandardTab = True
             BorderStyle = BorderStyle.None
+            ScrollBars = ScrollBars.None
             BackgroundColor = SystemColors.AppWorkspace
             TabStop = False
         End Sub
@@ -810,6 +884,14 @@ Namespace GrapeCity.Win.ElTabelle
             mobjSheet.subMouseDown(e, e.X, e.Y, False)
         End Sub
 
+        Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
+            mobjSheet.subMouseUp()
+        End Sub
+
+        Protected Overrides Sub OnMouseWheel(ByVal e As MouseEventArgs)
+            If Focused Then mobjSheet.subWheel(e)
+        End Sub
+
         Protected Overrides Sub OnGotFocus(ByVal e As EventArgs)
             MyBase.OnGotFocus(e)
             mobjSheet.subInnerGotFocus()
@@ -824,6 +906,7 @@ Namespace GrapeCity.Win.ElTabelle
         Friend Sub New(ByVal objSheet As MultiRowSheet)
             mobjSheet = objSheet
             BorderStyle = BorderStyle.None
+            ScrollBars = ScrollBars.None
             AutoSize = False
             TabStop = False
         End Sub
@@ -843,17 +926,13 @@ Namespace GrapeCity.Win.ElTabelle
 
         Protected Overrides Sub OnKeyPress(ByVal e As KeyPressEventArgs)
             If Not Char.IsControl(e.KeyChar) Then
+                ' The text as it would be: digits, a minus in front of a number, and no more
+                ' decimals than the cell's editor allows.
                 Dim objT As TemplateCell = mobjSheet.ActiveCell.mobjTemplate
-                Dim strRest As String = Me.Text.Remove(Me.SelectionStart, Me.SelectionLength)
-                Select Case e.KeyChar
-                    Case "0"c To "9"c
-                    Case "."c
-                        If objT.Decimals = 0 OrElse strRest.Contains(".") Then e.Handled = True
-                    Case "-"c
-                        If objT.Kind <> "number" OrElse Me.SelectionStart <> 0 OrElse strRest.Contains("-") Then e.Handled = True
-                    Case Else
-                        e.Handled = True
-                End Select
+                Dim strNew As String = Me.Text.Remove(Me.SelectionStart, Me.SelectionLength).Insert(Me.SelectionStart, e.KeyChar)
+                Dim strPattern As String = "^" & If(objT.Kind = "number", "-?", "") & "[0-9]*"
+                If objT.Decimals > 0 Then strPattern &= "(\.[0-9]{0," & objT.Decimals & "})?"
+                If Not System.Text.RegularExpressions.Regex.IsMatch(strNew, strPattern & "$") Then e.Handled = True
             End If
             MyBase.OnKeyPress(e)
         End Sub
@@ -861,6 +940,15 @@ Namespace GrapeCity.Win.ElTabelle
         Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
             mobjSheet.subMouseDown(e, e.X + Left, e.Y + Top, True)
             MyBase.OnMouseDown(e)
+        End Sub
+
+        Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
+            MyBase.OnMouseUp(e)
+            mobjSheet.subMouseUp()
+        End Sub
+
+        Protected Overrides Sub OnMouseWheel(ByVal e As MouseEventArgs)
+            If Focused Then mobjSheet.subWheel(e)
         End Sub
 
         Protected Overrides Sub OnGotFocus(ByVal e As EventArgs)

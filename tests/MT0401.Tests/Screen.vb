@@ -16,6 +16,7 @@ Friend NotInheritable Class Screen
     Public ReadOnly Messages As New List(Of String)
     Private ReadOnly mAnswers As New Queue(Of Func(Of Form, Boolean))
     Private ReadOnly mSeen As New HashSet(Of Form)
+    Private ReadOnly mWaited As New Dictionary(Of Form, Integer)     ' every dialog seen, with the ticks it waited
     Private WithEvents mTimer As New Timer With {.Interval = 40}
 
     Public Sub New()
@@ -32,39 +33,62 @@ Friend NotInheritable Class Screen
         Next
     End Sub
 
-    ''' <summary>An answer for a message box: presses its button that gives the result.</summary>
+    ''' <summary>An answer for a message box: closes it with that result, as its button does.</summary>
     Public Shared Function Reply(ByVal result As DialogResult) As Func(Of Form, Boolean)
         Return Function(f)
-                   For Each b As Button In CType(Field(f, "buttons"), Button())
-                       If b IsNot Nothing AndAlso b.DialogResult = result Then b.PerformClick() : Return True
-                   Next
-                   Return False
+                   If Field(f, "msgbox_text") Is Nothing Then Return False
+                   f.DialogResult = result
+                   Return True
                End Function
     End Function
 
-    ''' <summary>An answer for a dialog of the program: the action works on its controls.</summary>
+    ''' <summary>An answer for a dialog of type T: the action works on its controls.</summary>
     Public Shared Function Dialog(Of T As Form)(ByVal action As Action(Of T)) As Func(Of Form, Boolean)
         Return Function(f)
-                   action(CType(f, T))
+                   If Not TypeOf f Is T Then Return False
+                   ' Posted, so that a dialog it opens runs after this timer tick and gets answered too.
+                   f.BeginInvoke(New Action(Sub() action(CType(f, T))))
                    Return True
                End Function
     End Function
 
     Private Sub mTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles mTimer.Tick
-        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-            If f Is Form OrElse Not f.Visible OrElse Not f.Modal OrElse mSeen.Contains(f) Then Continue For
-            mSeen.Add(f)
-            Dim strText As Object = Field(f, "msgbox_text")
-            If strText IsNot Nothing Then Messages.Add(strText.ToString)
-            If mAnswers.Count > 0 Then
-                mAnswers.Dequeue()(f)
+        ' Only the topmost dialog is answered; the one under it gets its turn when it is on top.
+        Dim f As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x IsNot Form AndAlso x.Visible AndAlso x.Modal)
+        If f Is Nothing OrElse mSeen.Contains(f) Then Exit Sub
+        Dim intWaited As Integer
+        mWaited.TryGetValue(f, intWaited)
+        mWaited(f) = intWaited + 1
+        Dim strText As Object = Field(f, "msgbox_text")
+        Try
+            If mAnswers.Count > 0 AndAlso mAnswers.Peek()(f) Then
+                mAnswers.Dequeue()
             ElseIf strText IsNot Nothing Then
                 Reply(DialogResult.OK)(f)
             Else
+                If intWaited < 100 Then Exit Sub    ' a dialog of the program waits a while for its answer
                 f.Close()
             End If
-        Next
+        Catch ex As Exception
+            Messages.Add("! " & ex.Message)
+            f.Close()
+        End Try
+        mSeen.Add(f)
+        If strText IsNot Nothing Then Messages.Add(strText.ToString)
     End Sub
+
+    ''' <summary>An answer for a dialog of type T: types into its first text box and presses the button so captioned.</summary>
+    Public Shared Function Enter(Of T As Form)(ByVal strText As String, ByVal strButton As String) As Func(Of Form, Boolean)
+        Return Dialog(Of T)(Sub(f)
+                                Controls(Of TextBox)(f).First().Text = strText
+                                Controls(Of Button)(f).First(Function(b) b.Text.Contains(strButton)).PerformClick()
+                            End Sub)
+    End Function
+
+    ''' <summary>The controls of type T inside a parent, at any depth.</summary>
+    Public Shared Function Controls(Of T As Control)(ByVal parent As Control) As IEnumerable(Of T)
+        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) Controls(Of T)(c).Concat(If(TypeOf c Is T, {CType(c, T)}, New T() {})))
+    End Function
 
     Private Shared Function Field(ByVal obj As Object, ByVal strName As String) As Object
         Dim fi As FieldInfo = obj.GetType.GetField(strName, BindingFlags.NonPublic Or BindingFlags.Instance)
@@ -106,6 +130,10 @@ Friend NotInheritable Class Screen
         Pump()
         mTimer.Stop()
         mTimer.Dispose()
+        ' Closed dialogs stay undisposed; at exit their finalizers would lay out controls whose fonts are gone.
+        For Each f As Form In mWaited.Keys
+            GC.SuppressFinalize(f)
+        Next
     End Sub
 
     ''' <summary>A value from the database, read through the program's own connection.</summary>
