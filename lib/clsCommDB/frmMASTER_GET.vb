@@ -63,6 +63,17 @@ Namespace frmMASTER_GET
         Private mbtnCancel As Button
         Private mdtbList As DataTable
 
+        ''' <summary>
+        ''' この部品の版（"2.0.0.0"）。fncInitDB はこれが 2000 以上の時に表示ｿｰﾄを渡す。
+        ''' Mono の Form.ProductVersion は AssemblyVersion 属性しか見ず常に "1.0.0.0" を返すため、
+        ''' アセンブリの版をそのまま返す。
+        ''' </summary>
+        Public Shadows ReadOnly Property ProductVersion As String
+            Get
+                Return GetType(mfrmMASTER_GET).Assembly.GetName().Version.ToString
+            End Get
+        End Property
+
         Public Sub New()
             Dim fntText As New Font("ＭＳ ゴシック", 12.0!, FontStyle.Regular, GraphicsUnit.Point, CType(128, Byte))
             Dim fntLabel As New Font("MS UI Gothic", 11.25!, FontStyle.Regular, GraphicsUnit.Point, CType(128, Byte))
@@ -73,7 +84,7 @@ Namespace frmMASTER_GET
             Me.MinimizeBox = False
             Me.ShowInTaskbar = False
             Me.KeyPreview = True
-            Me.StartPosition = FormStartPosition.CenterParent
+            Me.StartPosition = FormStartPosition.CenterScreen
             Me.ClientSize = New Size(440, 440)
             Me.Font = fntLabel
 

@@ -49,7 +49,7 @@ Namespace frmSYOHN_SELECT
             Me.MinimizeBox = False
             Me.ShowInTaskbar = False
             Me.KeyPreview = True
-            Me.StartPosition = FormStartPosition.CenterParent
+            Me.StartPosition = FormStartPosition.CenterScreen
             Me.ClientSize = New Size(640, 480)
             Me.Font = fntLabel
 
@@ -71,11 +71,14 @@ Namespace frmSYOHN_SELECT
                 .RowHeadersVisible = False
                 .AutoGenerateColumns = False
                 .StandardTab = True
-                .Columns.Add(New DataGridViewTextBoxColumn With {.Name = "CD", .DataPropertyName = "CD", .HeaderText = "商品コード", .Width = 150})
+                .Columns.Add(New DataGridViewTextBoxColumn With {.Name = "CD", .DataPropertyName = "CD", .HeaderText = "商品コード", .Width = 150, _
+                                                                 .SortMode = DataGridViewColumnSortMode.NotSortable})
                 .Columns("CD").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                 .Columns.Add(New DataGridViewTextBoxColumn With {.Name = "NM", .DataPropertyName = "NM", .HeaderText = "商品名", _
-                                                                 .AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill})
-                .Columns.Add(New DataGridViewTextBoxColumn With {.Name = "BAIKA", .DataPropertyName = "BAIKA", .Width = 110})
+                                                                 .AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill, _
+                                                                 .SortMode = DataGridViewColumnSortMode.NotSortable})
+                .Columns.Add(New DataGridViewTextBoxColumn With {.Name = "BAIKA", .DataPropertyName = "BAIKA", .Width = 110, _
+                                                                 .SortMode = DataGridViewColumnSortMode.NotSortable})
                 .Columns("BAIKA").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                 .Columns("BAIKA").DefaultCellStyle.Format = "#,##0"
             End With

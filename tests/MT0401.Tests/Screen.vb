@@ -16,7 +16,8 @@ Friend NotInheritable Class Screen
     Public ReadOnly Messages As New List(Of String)
     Private ReadOnly mAnswers As New Queue(Of Func(Of Form, Boolean))
     Private ReadOnly mSeen As New HashSet(Of Form)
-    Private ReadOnly mWaited As New Dictionary(Of Form, Integer)     ' every dialog seen, with the ticks it waited
+    Private ReadOnly mWaited As New Dictionary(Of Form, Integer)
+    Private ReadOnly mForms As New List(Of Form)                      ' every form opened, in order
     Private WithEvents mTimer As New Timer With {.Interval = 40}
 
     Public Sub New()
@@ -54,7 +55,8 @@ Friend NotInheritable Class Screen
 
     Private Sub mTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles mTimer.Tick
         ' Only the topmost dialog is answered; the one under it gets its turn when it is on top.
-        Dim f As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x IsNot Form AndAlso x.Visible AndAlso x.Modal)
+        mForms.AddRange(Application.OpenForms.Cast(Of Form)().Except(mForms).ToArray())
+        Dim f As Form = mForms.Where(Function(x) x IsNot Form AndAlso x.Visible AndAlso x.Modal).LastOrDefault()
         If f Is Nothing OrElse mSeen.Contains(f) Then Exit Sub
         Dim intWaited As Integer
         mWaited.TryGetValue(f, intWaited)
@@ -131,7 +133,7 @@ Friend NotInheritable Class Screen
         mTimer.Stop()
         mTimer.Dispose()
         ' Closed dialogs stay undisposed; at exit their finalizers would lay out controls whose fonts are gone.
-        For Each f As Form In mWaited.Keys
+        For Each f As Form In mForms
             GC.SuppressFinalize(f)
         Next
     End Sub
