@@ -273,7 +273,6 @@ Module modMyTool
             ' When blnChk_Cancel is True the message is suppressed. The return value is the same
             ' either way.
             If Not blnChk_Cancel Then
-                strMsg = "商品コードのチェックディジット エラー"
                 MessageBox.Show(strMsg, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End If

@@ -20,7 +20,17 @@ Friend NotInheritable Class Screen
     Private ReadOnly mForms As New List(Of Form)                      ' every form opened, in order
     Private WithEvents mTimer As New Timer With {.Interval = 40}
 
-    Public Sub New()
+    ' The settings files as the build left them; each screen starts from them unless told to keep
+    ' what an earlier screen wrote.
+    Private Shared ReadOnly mIni As Dictionary(Of String, Byte()) =
+        IO.Directory.GetFiles(IO.Path.Combine(Application.StartupPath, "INI")).ToDictionary(Function(p) p, AddressOf IO.File.ReadAllBytes)
+
+    Public Sub New(Optional ByVal blnKeepSettings As Boolean = False)
+        If Not blnKeepSettings Then
+            For Each kv In mIni
+                IO.File.WriteAllBytes(kv.Key, kv.Value)
+            Next
+        End If
         mTimer.Start()
         Form = New frmMT0401()
         Form.Show()
@@ -86,6 +96,26 @@ Friend NotInheritable Class Screen
                                 Controls(Of Button)(f).First(Function(b) b.Text.Contains(strButton)).PerformClick()
                             End Sub)
     End Function
+
+    ''' <summary>An answer for a list dialog of type T: puts the cursor on the row with that code and presses select.</summary>
+    Public Shared Function Choose(Of T As Form)(ByVal strCode As String) As Func(Of Form, Boolean)
+        Return Dialog(Of T)(Sub(f)
+                                Dim dgv As DataGridView = Controls(Of DataGridView)(f).First()
+                                Dim row As DataGridViewRow = dgv.Rows.Cast(Of DataGridViewRow)().First(
+                                    Function(r) r.Cells.Cast(Of DataGridViewCell)().Any(Function(c) Convert.ToString(c.Value) = strCode))
+                                dgv.CurrentCell = row.Cells.Cast(Of DataGridViewCell)().First(Function(c) c.Visible)
+                                Controls(Of Button)(f).First(Function(b) b.Text.Contains("選択")).PerformClick()
+                            End Sub)
+    End Function
+
+    ''' <summary>Values typed into the grid's cells one after another, each followed by Enter.</summary>
+    Public Sub Grid(ParamArray strValues() As String)
+        For Each strValue In strValues
+            If strValue IsNot Nothing Then Form.mrsMEISAI.ActiveCell.Text = strValue
+            Form.mrsMEISAI.KeyAction(GrapeCity.Win.ElTabelle.MKeyAction.NextColumn)
+            Pump()
+        Next
+    End Sub
 
     ''' <summary>The controls of type T inside a parent, at any depth.</summary>
     Public Shared Function Controls(Of T As Control)(ByVal parent As Control) As IEnumerable(Of T)
