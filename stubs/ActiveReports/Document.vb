@@ -91,12 +91,6 @@ Namespace DataDynamics.ActiveReports.Document
             mlstItems.Add(New PageItem With {.Kind = knd, .Rect = rct, .Weight = sngWeight})
         End Sub
 
-        ''' <summary>The texts on the page, top to bottom.</summary>
-        Public Function GetTexts() As List(Of String)
-            Return (From itm In mlstItems Where itm.Kind = ItemKind.Text
-                    Order By itm.Rect.Top, itm.Rect.Left Select itm.Text).ToList
-        End Function
-
         ''' <summary>
         ''' Draws the page in the Graphics' current unit, its top left corner at x, y, sngPerInch
         ''' units to the inch, the fonts' point sizes times sngFontScale.

@@ -66,6 +66,7 @@ Friend NotInheritable Class Screen
     Private Sub mTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles mTimer.Tick
         ' Only the topmost dialog is answered; the one under it gets its turn when it is on top.
         mForms.AddRange(Application.OpenForms.Cast(Of Form)().Except(mForms).ToArray())
+        mSeen.RemoveWhere(Function(x) Not x.Visible)     ' the program shows some dialogs again and again
         Dim f As Form = mForms.Where(Function(x) x IsNot Form AndAlso x.Visible AndAlso x.Modal).LastOrDefault()
         If f Is Nothing OrElse mSeen.Contains(f) Then Exit Sub
         Dim intWaited As Integer
@@ -117,6 +118,17 @@ Friend NotInheritable Class Screen
         Next
     End Sub
 
+    ''' <summary>Registers a new slip of (JAN, quantity) lines from the screen; returns its number.</summary>
+    Public Function Register(ParamArray strLines() As String) As Integer
+        Dim intDenp As Integer = CInt(Form.txtDenp.Text)
+        Press(Form.txtDDate, Keys.Enter)
+        For i As Integer = 0 To strLines.Length - 1 Step 2
+            Grid(strLines(i), strLines(i + 1), Nothing, Nothing, Nothing)
+        Next
+        FKey(12)
+        Return intDenp
+    End Function
+
     ''' <summary>The controls of type T inside a parent, at any depth.</summary>
     Public Shared Function Controls(Of T As Control)(ByVal parent As Control) As IEnumerable(Of T)
         Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) Controls(Of T)(c).Concat(If(TypeOf c Is T, {CType(c, T)}, New T() {})))
@@ -138,10 +150,30 @@ Friend NotInheritable Class Screen
     ''' <summary>A key pressed on a control: its KeyDown handlers run as for a real key.</summary>
     Public Sub Press(ByVal ctrl As Control, ByVal key As Keys)
         If ctrl IsNot Form Then ctrl.Focus()
-        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance) _
-            .Invoke(ctrl, New Object() {New KeyEventArgs(key)})
+        KeyDown(ctrl, key)
         Pump()
     End Sub
+
+    ''' <summary>A mouse click on a control: its Click handlers run.</summary>
+    Public Sub Click(ByVal ctrl As Control)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance) _
+            .Invoke(ctrl, New Object() {EventArgs.Empty})
+        Pump()
+    End Sub
+
+    Public Shared Sub KeyDown(ByVal ctrl As Control, ByVal key As Keys)
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance) _
+            .Invoke(ctrl, New Object() {New KeyEventArgs(key)})
+    End Sub
+
+    ''' <summary>An answer for a system dialog (the print dialog): presses its accept button.</summary>
+    Public Shared Function Accept() As Func(Of Form, Boolean)
+        Return Function(f)
+                   If f.AcceptButton Is Nothing Then Return False
+                   f.BeginInvoke(New Action(AddressOf CType(f.AcceptButton, Button).PerformClick))
+                   Return True
+               End Function
+    End Function
 
     ''' <summary>A function key (1-24) pressed on the key panel, as frmMT0401_KeyDown passes it on.</summary>
     Public Sub FKey(ByVal intKey As Integer)
