@@ -23,50 +23,25 @@ Namespace clsBUMON
 
         '概要：会社の部門すべての CD / NM を dtb に入れ直す(CD 順)
         Public Function fncSQL_DataTable_Index_Get(ByVal dtb As DataTable) As Boolean
-            Dim strSQL As String = " SELECT CD, NM FROM BUMON WHERE KAISYA = :KAISYA ORDER BY CD"
-            Try
-                Dim cmd As New OracleCommand(strSQL, mcnnMate)
-                cmd.Parameters.AddWithValue("KAISYA", mintKAISYA)
-                dtb.Clear()
-                Using rdr As OracleDataReader = cmd.ExecuteReader()
-                    While rdr.Read()
-                        Dim dtr As DataRow = dtb.NewRow()
-                        dtr("CD") = Convert.ChangeType(rdr("CD"), dtb.Columns("CD").DataType)
-                        dtr("NM") = CStr(rdr("NM"))
-                        dtb.Rows.Add(dtr)
-                    End While
-                End Using
-                Return True
-            Catch ex As Exception
-                If mobjcommDB IsNot Nothing Then mobjcommDB.psbログ出力ERR("clsBUMON", strSQL, ex)
-                Return False
-            End Try
+            Return clsCommDB.fncFill(mcnnMate, mobjcommDB, "clsBUMON", " SELECT CD, NM FROM BUMON WHERE KAISYA = :KAISYA ORDER BY CD", _
+                                     dtb, "KAISYA", mintKAISYA)
         End Function
 
         '概要：mudtBUMON(0).mintKAISYA / mintCD の部門を mudtBUMON(0) に読む。無ければ False
         Public Function fnc部門_get() As Boolean
-            Dim strSQL As String = " SELECT NM, TAXNO, SIRTAX, IKUBN FROM BUMON WHERE KAISYA = :KAISYA AND CD = :CD"
             With mudtBUMON(0)
                 .mstrNM = ""
                 .mintTAXNO = 0
                 .mintSIRTAX = 0
                 .mintIKUBN = 0
-                Try
-                    Dim cmd As New OracleCommand(strSQL, mcnnMate)
-                    cmd.Parameters.AddWithValue("KAISYA", .mintKAISYA)
-                    cmd.Parameters.AddWithValue("CD", .mintCD)
-                    Using rdr As OracleDataReader = cmd.ExecuteReader()
-                        If Not rdr.Read() Then Return False
-                        .mstrNM = CStr(rdr("NM"))
-                        .mintTAXNO = CInt(rdr("TAXNO"))
-                        .mintSIRTAX = CInt(rdr("SIRTAX"))
-                        .mintIKUBN = CInt(rdr("IKUBN"))
-                    End Using
-                    Return True
-                Catch ex As Exception
-                    If mobjcommDB IsNot Nothing Then mobjcommDB.psbログ出力ERR("clsBUMON", strSQL, ex)
-                    Return False
-                End Try
+                Dim dtr As DataRow = clsCommDB.fncRow_Get(mcnnMate, mobjcommDB, "clsBUMON", _
+                    " SELECT NM, TAXNO, SIRTAX, IKUBN FROM BUMON WHERE KAISYA = :KAISYA AND CD = :CD", "KAISYA", .mintKAISYA, "CD", .mintCD)
+                If dtr Is Nothing Then Return False
+                .mstrNM = CStr(dtr("NM"))
+                .mintTAXNO = CInt(dtr("TAXNO"))
+                .mintSIRTAX = CInt(dtr("SIRTAX"))
+                .mintIKUBN = CInt(dtr("IKUBN"))
+                Return True
             End With
         End Function
     End Class

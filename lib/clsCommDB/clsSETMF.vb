@@ -31,30 +31,22 @@ Namespace clsSETMF
             Dim lst As New List(Of Data)
             lst.Add(New Data)                       '0 番は使わない
             mudtSETMF = New Data(0) {}
-            Try
-                Dim cmd As New OracleCommand(strSQL, mcnnMate)
-                cmd.Parameters.AddWithValue("KAISYA", mintKaisya)
-                cmd.Parameters.AddWithValue("TENPO", mintTenpo)
-                cmd.Parameters.AddWithValue("CD", mlngCd)
-                Using rdr As OracleDataReader = cmd.ExecuteReader()
-                    While rdr.Read()
-                        Dim udt As New Data
-                        udt.mintGYO = CInt(rdr("GYO"))
-                        udt.mlngJAN = CLng(rdr("JAN"))
-                        udt.mdecKOSU = CDec(rdr("KOSU"))
-                        udt.mdecDKIN = CDec(rdr("DKIN"))
-                        udt.mdecDKINS = CDec(rdr("DKINS"))
-                        udt.mdecUKIN = CDec(rdr("UKIN"))
-                        udt.mdecUKINS = CDec(rdr("UKINS"))
-                        lst.Add(udt)
-                    End While
-                End Using
-                mudtSETMF = lst.ToArray()
-                Return lst.Count - 1
-            Catch ex As Exception
-                If mobjcommDB IsNot Nothing Then mobjcommDB.psbログ出力ERR("clsSETMF", strSQL, ex)
-                Return -1
-            End Try
+            Dim dtb As New DataTable
+            If Not clsCommDB.fncFill(mcnnMate, mobjcommDB, "clsSETMF", strSQL, dtb, _
+                                     "KAISYA", mintKaisya, "TENPO", mintTenpo, "CD", mlngCd) Then Return -1
+            For Each dtr As DataRow In dtb.Rows
+                Dim udt As New Data
+                udt.mintGYO = CInt(dtr("GYO"))
+                udt.mlngJAN = CLng(dtr("JAN"))
+                udt.mdecKOSU = CDec(dtr("KOSU"))
+                udt.mdecDKIN = CDec(dtr("DKIN"))
+                udt.mdecDKINS = CDec(dtr("DKINS"))
+                udt.mdecUKIN = CDec(dtr("UKIN"))
+                udt.mdecUKINS = CDec(dtr("UKINS"))
+                lst.Add(udt)
+            Next
+            mudtSETMF = lst.ToArray()
+            Return lst.Count - 1
         End Function
     End Class
 

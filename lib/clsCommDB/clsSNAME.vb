@@ -22,28 +22,18 @@ Namespace clsSNAME
 
         '概要：mudtSNAME(0) の KAISYA / MAIN / SUB の行を読む。無ければ値を 0 にして False
         Public Function fncその他名_get() As Boolean
-            Dim strSQL As String = " SELECT NM, VALUE1, VALUE2 FROM SNAME" & _
-                                   " WHERE KAISYA = :KAISYA AND MAIN = :MAIN AND SUB = :SUB"
             With mudtSNAME(0)
                 .mstrNM = ""
                 .mdecVALUE1 = 0
                 .mdecVALUE2 = 0
-                Try
-                    Dim cmd As New OracleCommand(strSQL, mcnnMate)
-                    cmd.Parameters.AddWithValue("KAISYA", .mintKAISYA)
-                    cmd.Parameters.AddWithValue("MAIN", .mintMAIN)
-                    cmd.Parameters.AddWithValue("SUB", .mlngSUB)
-                    Using rdr As OracleDataReader = cmd.ExecuteReader()
-                        If Not rdr.Read() Then Return False
-                        .mstrNM = CStr(rdr("NM"))
-                        .mdecVALUE1 = CDec(rdr("VALUE1"))
-                        .mdecVALUE2 = CDec(rdr("VALUE2"))
-                    End Using
-                    Return True
-                Catch ex As Exception
-                    If mobjcommDB IsNot Nothing Then mobjcommDB.psbログ出力ERR("clsSNAME", strSQL, ex)
-                    Return False
-                End Try
+                Dim dtr As DataRow = clsCommDB.fncRow_Get(mcnnMate, mobjcommDB, "clsSNAME", _
+                    " SELECT NM, VALUE1, VALUE2 FROM SNAME WHERE KAISYA = :KAISYA AND MAIN = :MAIN AND SUB = :SUB", _
+                    "KAISYA", .mintKAISYA, "MAIN", .mintMAIN, "SUB", .mlngSUB)
+                If dtr Is Nothing Then Return False
+                .mstrNM = CStr(dtr("NM"))
+                .mdecVALUE1 = CDec(dtr("VALUE1"))
+                .mdecVALUE2 = CDec(dtr("VALUE2"))
+                Return True
             End With
         End Function
     End Class

@@ -58,33 +58,24 @@ Namespace clsSYOHN
             udt.mlngCD = mudtSYOHN(0).mlngCD
             udt.mstrNM = ""
             mudtSYOHN(0) = udt
-            Try
-                Dim cmd As New OracleCommand(strSQL, mcnnMate)
-                cmd.Parameters.AddWithValue("KAISYA", udt.mintKAISYA)
-                cmd.Parameters.AddWithValue("CD", udt.mlngCD)
-                cmd.Parameters.AddWithValue("TENPO", fncTenpo検索(udt.mintTENPO))
-                Using rdr As OracleDataReader = cmd.ExecuteReader()
-                    If Not rdr.Read() Then Return False
-                    udt.mstrNM = CStr(rdr("NM"))
-                    udt.mintBUMON = CInt(rdr("BUMON"))
-                    udt.mintSIIRE = CInt(rdr("SIIRE"))
-                    udt.mintMAKER = CInt(rdr("MAKER"))
-                    udt.mintSETKUB = CInt(rdr("SETKUB"))
-                    udt.mintSIRTAX = CInt(rdr("SIRTAX"))
-                    udt.mintITAK = CInt(rdr("ITAK"))
-                    udt.mdecDKIN = CDec(rdr("DKIN"))
-                    udt.mdecDKINS = CDec(rdr("DKINS"))
-                    udt.mdecUKIN = CDec(rdr("UKIN"))
-                    udt.mdecUKINS = CDec(rdr("UKINS"))
-                    udt.mdecZKOSU = CDec(rdr("ZKOSU"))
-                    udt.mintDELDATE = CInt(rdr("DELDATE"))
-                End Using
-                mudtSYOHN(0) = udt
-                Return True
-            Catch ex As Exception
-                If mobjcommDB IsNot Nothing Then mobjcommDB.psbログ出力ERR("clsSYOHN", strSQL, ex)
-                Return False
-            End Try
+            Dim dtr As DataRow = clsCommDB.fncRow_Get(mcnnMate, mobjcommDB, "clsSYOHN", strSQL, _
+                "KAISYA", udt.mintKAISYA, "CD", udt.mlngCD, "TENPO", fncTenpo検索(udt.mintTENPO))
+            If dtr Is Nothing Then Return False
+            udt.mstrNM = CStr(dtr("NM"))
+            udt.mintBUMON = CInt(dtr("BUMON"))
+            udt.mintSIIRE = CInt(dtr("SIIRE"))
+            udt.mintMAKER = CInt(dtr("MAKER"))
+            udt.mintSETKUB = CInt(dtr("SETKUB"))
+            udt.mintSIRTAX = CInt(dtr("SIRTAX"))
+            udt.mintITAK = CInt(dtr("ITAK"))
+            udt.mdecDKIN = CDec(dtr("DKIN"))
+            udt.mdecDKINS = CDec(dtr("DKINS"))
+            udt.mdecUKIN = CDec(dtr("UKIN"))
+            udt.mdecUKINS = CDec(dtr("UKINS"))
+            udt.mdecZKOSU = CDec(dtr("ZKOSU"))
+            udt.mintDELDATE = CInt(dtr("DELDATE"))
+            mudtSYOHN(0) = udt
+            Return True
         End Function
 
         '概要：mintKaisya / mintTenpo / mlngCd の商品が有るか(店舗は fnc商品_get と同じ規則)

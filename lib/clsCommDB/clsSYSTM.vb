@@ -27,23 +27,15 @@ Namespace clsSYSTM
 
         '概要：mudtSYSTM(0).mintKAISYA の行を mudtSYSTM(0) に読む。無ければ False
         Public Function fncシステム_get() As Boolean
-            Dim strSQL As String = " SELECT NM, HASU, SIDENGYO, IDDENGYO FROM SYSTM WHERE KAISYA = :KAISYA"
             With mudtSYSTM(0)
-                Try
-                    Dim cmd As New OracleCommand(strSQL, mcnnMate)
-                    cmd.Parameters.AddWithValue("KAISYA", .mintKAISYA)
-                    Using rdr As OracleDataReader = cmd.ExecuteReader()
-                        If Not rdr.Read() Then Return False
-                        .mstrNM = CStr(rdr("NM"))
-                        .mintHASU = CInt(rdr("HASU"))
-                        .mintSIDENGYO = CInt(rdr("SIDENGYO"))
-                        .mintIDDENGYO = CInt(rdr("IDDENGYO"))
-                    End Using
-                    Return True
-                Catch ex As Exception
-                    If mobjcommDB IsNot Nothing Then mobjcommDB.psbログ出力ERR("clsSYSTM", strSQL, ex)
-                    Return False
-                End Try
+                Dim dtr As DataRow = clsCommDB.fncRow_Get(mcnnMate, mobjcommDB, "clsSYSTM", _
+                    " SELECT NM, HASU, SIDENGYO, IDDENGYO FROM SYSTM WHERE KAISYA = :KAISYA", "KAISYA", .mintKAISYA)
+                If dtr Is Nothing Then Return False
+                .mstrNM = CStr(dtr("NM"))
+                .mintHASU = CInt(dtr("HASU"))
+                .mintSIDENGYO = CInt(dtr("SIDENGYO"))
+                .mintIDDENGYO = CInt(dtr("IDDENGYO"))
+                Return True
             End With
         End Function
     End Class

@@ -17,47 +17,22 @@ Namespace clsTANTO
 
         '概要：会社の担当者すべての CD / NM を dtb に入れ直す(CD 順)
         Public Function fncSQL_DataTable_Index_Get(ByVal dtb As DataTable) As Boolean
-            Dim strSQL As String = " SELECT CD, NM FROM TANTO WHERE KAISYA = :KAISYA ORDER BY CD"
-            Try
-                Dim cmd As New OracleCommand(strSQL, mcnnMate)
-                cmd.Parameters.AddWithValue("KAISYA", mintKAISYA)
-                dtb.Clear()
-                Using rdr As OracleDataReader = cmd.ExecuteReader()
-                    While rdr.Read()
-                        Dim dtr As DataRow = dtb.NewRow()
-                        dtr("CD") = Convert.ChangeType(rdr("CD"), dtb.Columns("CD").DataType)
-                        dtr("NM") = CStr(rdr("NM"))
-                        dtb.Rows.Add(dtr)
-                    End While
-                End Using
-                Return True
-            Catch ex As Exception
-                If mobjcommDB IsNot Nothing Then mobjcommDB.psbログ出力ERR("clsTANTO", strSQL, ex)
-                Return False
-            End Try
+            Return clsCommDB.fncFill(mcnnMate, mobjcommDB, "clsTANTO", " SELECT CD, NM FROM TANTO WHERE KAISYA = :KAISYA ORDER BY CD", _
+                                     dtb, "KAISYA", mintKAISYA)
         End Function
 
         '概要：mintKAISYA / mlngCD の担当者を読む。無ければ False
         Public Function fncTANTO_Check() As Boolean
-            Dim strSQL As String = " SELECT NM, PASS, TLEVEL FROM TANTO WHERE KAISYA = :KAISYA AND CD = :CD"
             mstrTANTO_Name = ""
             mintPassWord = 0
             mintLevel = 0
-            Try
-                Dim cmd As New OracleCommand(strSQL, mcnnMate)
-                cmd.Parameters.AddWithValue("KAISYA", mintKAISYA)
-                cmd.Parameters.AddWithValue("CD", mlngCD)
-                Using rdr As OracleDataReader = cmd.ExecuteReader()
-                    If Not rdr.Read() Then Return False
-                    mstrTANTO_Name = CStr(rdr("NM"))
-                    mintPassWord = CInt(rdr("PASS"))
-                    mintLevel = CInt(rdr("TLEVEL"))
-                End Using
-                Return True
-            Catch ex As Exception
-                If mobjcommDB IsNot Nothing Then mobjcommDB.psbログ出力ERR("clsTANTO", strSQL, ex)
-                Return False
-            End Try
+            Dim dtr As DataRow = clsCommDB.fncRow_Get(mcnnMate, mobjcommDB, "clsTANTO", _
+                " SELECT NM, PASS, TLEVEL FROM TANTO WHERE KAISYA = :KAISYA AND CD = :CD", "KAISYA", mintKAISYA, "CD", mlngCD)
+            If dtr Is Nothing Then Return False
+            mstrTANTO_Name = CStr(dtr("NM"))
+            mintPassWord = CInt(dtr("PASS"))
+            mintLevel = CInt(dtr("TLEVEL"))
+            Return True
         End Function
     End Class
 

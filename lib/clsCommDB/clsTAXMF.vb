@@ -26,30 +26,21 @@ Namespace clsTAXMF
 
         '概要：mintKAISYA / mintCD の税率を mdecRITU1 / mdecRITU2 と mudtTAXMF(0) に読む。無ければ False
         Public Function fncTAXMF_Check() As Boolean
-            Dim strSQL As String = " SELECT NM, RITU1, RITU2, ZDATE FROM TAXMF WHERE KAISYA = :KAISYA AND CD = :CD"
             mdecRITU1 = 0
             mdecRITU2 = 0
             mudtTAXMF(0) = New Data With {.mintKAISYA = mintKAISYA, .mintCD = mintCD, .mstrNM = ""}
-            Try
-                Dim cmd As New OracleCommand(strSQL, mcnnMate)
-                cmd.Parameters.AddWithValue("KAISYA", mintKAISYA)
-                cmd.Parameters.AddWithValue("CD", mintCD)
-                Using rdr As OracleDataReader = cmd.ExecuteReader()
-                    If Not rdr.Read() Then Return False
-                    mdecRITU1 = CDec(rdr("RITU1"))
-                    mdecRITU2 = CDec(rdr("RITU2"))
-                    With mudtTAXMF(0)
-                        .mstrNM = CStr(rdr("NM"))
-                        .mdecRITU1 = mdecRITU1
-                        .mdecRITU2 = mdecRITU2
-                        .mintZDATE = CInt(rdr("ZDATE"))
-                    End With
-                End Using
-                Return True
-            Catch ex As Exception
-                If mobjcommDB IsNot Nothing Then mobjcommDB.psbログ出力ERR("clsTAXMF", strSQL, ex)
-                Return False
-            End Try
+            Dim dtr As DataRow = clsCommDB.fncRow_Get(mcnnMate, mobjcommDB, "clsTAXMF", _
+                " SELECT NM, RITU1, RITU2, ZDATE FROM TAXMF WHERE KAISYA = :KAISYA AND CD = :CD", "KAISYA", mintKAISYA, "CD", mintCD)
+            If dtr Is Nothing Then Return False
+            mdecRITU1 = CDec(dtr("RITU1"))
+            mdecRITU2 = CDec(dtr("RITU2"))
+            With mudtTAXMF(0)
+                .mstrNM = CStr(dtr("NM"))
+                .mdecRITU1 = mdecRITU1
+                .mdecRITU2 = mdecRITU2
+                .mintZDATE = CInt(dtr("ZDATE"))
+            End With
+            Return True
         End Function
     End Class
 

@@ -13,24 +13,8 @@ Namespace clsTENPO
 
         '概要：会社の店舗すべての CD / NM を dtb に入れ直す(CD 順)
         Public Function fncSQL_DataTable_Index_Get(ByVal dtb As DataTable) As Boolean
-            Dim strSQL As String = " SELECT CD, NM FROM TENPO WHERE KAISYA = :KAISYA ORDER BY CD"
-            Try
-                Dim cmd As New OracleCommand(strSQL, mcnnMate)
-                cmd.Parameters.AddWithValue("KAISYA", mintKAISYA)
-                dtb.Clear()
-                Using rdr As OracleDataReader = cmd.ExecuteReader()
-                    While rdr.Read()
-                        Dim dtr As DataRow = dtb.NewRow()
-                        dtr("CD") = Convert.ChangeType(rdr("CD"), dtb.Columns("CD").DataType)
-                        dtr("NM") = CStr(rdr("NM"))
-                        dtb.Rows.Add(dtr)
-                    End While
-                End Using
-                Return True
-            Catch ex As Exception
-                If mobjcommDB IsNot Nothing Then mobjcommDB.psbログ出力ERR("clsTENPO", strSQL, ex)
-                Return False
-            End Try
+            Return clsCommDB.fncFill(mcnnMate, mobjcommDB, "clsTENPO", " SELECT CD, NM FROM TENPO WHERE KAISYA = :KAISYA ORDER BY CD", _
+                                     dtb, "KAISYA", mintKAISYA)
         End Function
     End Class
 

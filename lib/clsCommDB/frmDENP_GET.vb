@@ -10,7 +10,7 @@ Namespace frmDENP_GET
     ''' gblnOutFlag / gintOut* に返す(gintOut連番 は連番 SEQ)。
     ''' </summary>
     Public Class mFrmDENP_GET
-        Inherits System.Windows.Forms.Form
+        Inherits clsCommDB.mFrmList
 
         Public mcnnMate As OracleConnection
         Public gobjCommDB As clsCommDB.mclsCommDB
@@ -42,81 +42,33 @@ Namespace frmDENP_GET
         Public gintOut区分 As Integer = 0
         Public gintOut連番 As Integer = 0
 
-        Private mdgvList As DataGridView
         Private mlblCount As Label
-        Private mbtnSelect As Button
-        Private mbtnCancel As Button
         Private mdtbList As DataTable
 
         Public Sub New()
-            Dim fntText As New Font("ＭＳ ゴシック", 11.25!, FontStyle.Regular, GraphicsUnit.Point, CType(128, Byte))
-            Dim fntLabel As New Font("MS UI Gothic", 11.25!, FontStyle.Regular, GraphicsUnit.Point, CType(128, Byte))
+            MyBase.New("移動伝票検索", 1110, 480, 11.25!)
+            fncAddColumn("S_DATE", "処理日付", 100, False)
+            fncAddColumn("DDATE", "伝票日付", 100, False)
+            fncAddColumn("TENPO", "出荷", 50, True)
+            fncAddColumn("TENPO_NM", "出荷店舗名", 120, False)
+            fncAddColumn("ATEN", "入荷", 50, True)
+            fncAddColumn("ATEN_NM", "入荷店舗名", 120, False)
+            fncAddColumn("DENP", "伝票番号", 90, True)
+            fncAddColumn("TANTO_NM", "担当者", 110, False)
+            fncAddColumn("GYOSU", "行数", 50, True)
+            fncAddColumn("KOSU", "数量計", 80, True)
+            fncAddColumn("DKEI", "原価計", 100, True)
+            fncAddColumn("UKEI", "売価計", 100, True)
 
-            Me.Text = "移動伝票検索"
-            Me.FormBorderStyle = FormBorderStyle.FixedDialog
-            Me.MaximizeBox = False
-            Me.MinimizeBox = False
-            Me.ShowInTaskbar = False
-            Me.KeyPreview = True
-            Me.StartPosition = FormStartPosition.CenterScreen
-            Me.ClientSize = New Size(1110, 480)
-            Me.Font = fntLabel
-
-            mdgvList = New DataGridView
-            With mdgvList
-                .Dock = DockStyle.Fill
-                .Font = fntText
-                .ReadOnly = True
-                .AllowUserToAddRows = False
-                .AllowUserToDeleteRows = False
-                .AllowUserToResizeRows = False
-                .MultiSelect = False
-                .SelectionMode = DataGridViewSelectionMode.FullRowSelect
-                .RowHeadersVisible = False
-                .AutoGenerateColumns = False
-                .StandardTab = True
-            End With
-            subAddColumn("S_DATE", "処理日付", 100, False)
-            subAddColumn("DDATE", "伝票日付", 100, False)
-            subAddColumn("TENPO", "出荷", 50, True)
-            subAddColumn("TENPO_NM", "出荷店舗名", 120, False)
-            subAddColumn("ATEN", "入荷", 50, True)
-            subAddColumn("ATEN_NM", "入荷店舗名", 120, False)
-            subAddColumn("DENP", "伝票番号", 90, True)
-            subAddColumn("TANTO_NM", "担当者", 110, False)
-            subAddColumn("GYOSU", "行数", 50, True)
-            subAddColumn("KOSU", "数量計", 80, True)
-            subAddColumn("DKEI", "原価計", 100, True)
-            subAddColumn("UKEI", "売価計", 100, True)
-
-            Dim pnlButton As New Panel With {.Dock = DockStyle.Bottom, .Height = 44}
             mlblCount = New Label With {.Location = New Point(8, 12), .Size = New Size(400, 24)}
-            mbtnSelect = New Button With {.Text = "選択(Enter)", .Size = New Size(120, 32), .Location = New Point(850, 6)}
-            mbtnCancel = New Button With {.Text = "終了(Esc)", .Size = New Size(120, 32), .Location = New Point(978, 6)}
-            pnlButton.Controls.AddRange(New Control() {mlblCount, mbtnSelect, mbtnCancel})
-
-            Me.Controls.Add(mdgvList)
-            Me.Controls.Add(pnlButton)
-
-            AddHandler mdgvList.CellDoubleClick, AddressOf mdgvList_CellDoubleClick
-            AddHandler mbtnSelect.Click, AddressOf mbtnSelect_Click
-            AddHandler mbtnCancel.Click, AddressOf mbtnCancel_Click
-        End Sub
-
-        Private Sub subAddColumn(ByVal strName As String, ByVal strHeader As String, ByVal intWidth As Integer, ByVal blnRight As Boolean)
-            Dim col As New DataGridViewTextBoxColumn With {.Name = strName, .DataPropertyName = strName, .HeaderText = strHeader, _
-                                                           .Width = intWidth, .SortMode = DataGridViewColumnSortMode.NotSortable}
-            If blnRight Then col.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-            mdgvList.Columns.Add(col)
+            mpnlButton.Controls.Add(mlblCount)
+            subAddControls(Nothing)
         End Sub
 
         ''' <summary>
         ''' 表示されるたびに出力を初期化し、一覧を作り直す。
         ''' </summary>
-        Protected Overrides Sub OnVisibleChanged(ByVal e As EventArgs)
-            MyBase.OnVisibleChanged(e)
-            If Not Me.Visible Then Exit Sub
-
+        Protected Overrides Sub subShow()
             gblnOutFlag = False
             gintOut処理日付 = 0
             gintOut伝票日付 = 0
@@ -199,7 +151,7 @@ Namespace frmDENP_GET
             Else
                 mlblCount.Text = mdtbList.Rows.Count.ToString & " 件"
             End If
-            mbtnSelect.Enabled = mdtbList.Rows.Count > 0
+            mbtnOK.Enabled = mdtbList.Rows.Count > 0
         End Sub
 
         '名称の表からコードの名称を引く(無ければ "未登録")
@@ -212,7 +164,7 @@ Namespace frmDENP_GET
         End Function
 
         '選択行を出力にして閉じる
-        Private Sub subSelect()
+        Protected Overrides Sub subOK()
             If mdgvList.CurrentRow Is Nothing Then Exit Sub
             Dim dtr As DataRow = CType(mdgvList.CurrentRow.DataBoundItem, DataRowView).Row
             gintOut処理日付 = CInt(dtr("INT_S_DATE"))
@@ -226,37 +178,9 @@ Namespace frmDENP_GET
             Me.Close()
         End Sub
 
-        Private Sub subCancel()
+        Protected Overrides Sub subCancel()
             gblnOutFlag = False
             Me.Close()
-        End Sub
-
-        Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
-            Select Case keyData
-                Case Keys.Enter
-                    If Me.ActiveControl Is mbtnCancel Then
-                        subCancel()
-                    Else
-                        subSelect()
-                    End If
-                    Return True
-                Case Keys.Escape, Keys.F1
-                    subCancel()
-                    Return True
-            End Select
-            Return MyBase.ProcessCmdKey(msg, keyData)
-        End Function
-
-        Private Sub mdgvList_CellDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
-            If e.RowIndex >= 0 Then subSelect()
-        End Sub
-
-        Private Sub mbtnSelect_Click(ByVal sender As Object, ByVal e As EventArgs)
-            subSelect()
-        End Sub
-
-        Private Sub mbtnCancel_Click(ByVal sender As Object, ByVal e As EventArgs)
-            subCancel()
         End Sub
 
     End Class

@@ -10,7 +10,7 @@ Namespace frmMASTER_GET
     ''' 条件行（mblnInCond1_Flag, mblnInCond2_Flag）が設定されていれば From～To でコードを絞り込む。
     ''' </summary>
     Public Class mfrmMASTER_GET
-        Inherits System.Windows.Forms.Form
+        Inherits clsCommDB.mFrmList
 
         Public mcnnMate As OracleConnection
         Public mobjCmn As clsCommDB.mclsCommDB
@@ -57,10 +57,6 @@ Namespace frmMASTER_GET
         Private mtxtCond2_From As TextBox
         Private mlblCond2_Kara As Label
         Private mtxtCond2_To As TextBox
-        Private mdgvList As DataGridView
-        Private mpnlButton As Panel
-        Private mbtnSelect As Button
-        Private mbtnCancel As Button
         Private mdtbList As DataTable
 
         ''' <summary>
@@ -75,18 +71,8 @@ Namespace frmMASTER_GET
         End Property
 
         Public Sub New()
-            Dim fntText As New Font("ＭＳ ゴシック", 12.0!, FontStyle.Regular, GraphicsUnit.Point, CType(128, Byte))
-            Dim fntLabel As New Font("MS UI Gothic", 11.25!, FontStyle.Regular, GraphicsUnit.Point, CType(128, Byte))
-
-            Me.Text = "マスタ検索"
-            Me.FormBorderStyle = FormBorderStyle.FixedDialog
-            Me.MaximizeBox = False
-            Me.MinimizeBox = False
-            Me.ShowInTaskbar = False
-            Me.KeyPreview = True
-            Me.StartPosition = FormStartPosition.CenterScreen
-            Me.ClientSize = New Size(440, 440)
-            Me.Font = fntLabel
+            MyBase.New("マスタ検索", 440, 440, 12.0!)
+            Dim fntText As Font = mdgvList.Font
 
             '条件行
             mpnlCond = New Panel With {.Dock = DockStyle.Top, .Height = 64}
@@ -102,40 +88,11 @@ Namespace frmMASTER_GET
                                                       mlblCond2, mtxtCond2_From, mlblCond2_Kara, mtxtCond2_To})
 
             '一覧
-            mdgvList = New DataGridView
-            With mdgvList
-                .Dock = DockStyle.Fill
-                .Font = fntText
-                .ReadOnly = True
-                .AllowUserToAddRows = False
-                .AllowUserToDeleteRows = False
-                .AllowUserToResizeRows = False
-                .MultiSelect = False
-                .SelectionMode = DataGridViewSelectionMode.FullRowSelect
-                .RowHeadersVisible = False
-                .AutoGenerateColumns = False
-                .StandardTab = True
-                .Columns.Add(New DataGridViewTextBoxColumn With {.Name = "CD", .DataPropertyName = "CD", .HeaderText = "コード", .Width = 110, _
-                                                                 .SortMode = DataGridViewColumnSortMode.NotSortable})
-                .Columns("CD").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                .Columns.Add(New DataGridViewTextBoxColumn With {.Name = "NM", .DataPropertyName = "NM", .HeaderText = "名称", _
-                                                                 .AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill, _
-                                                                 .SortMode = DataGridViewColumnSortMode.NotSortable})
-            End With
+            fncAddColumn("CD", "コード", 110, True)
+            fncAddColumn("NM", "名称", 100, False).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
 
-            'ボタン
-            mpnlButton = New Panel With {.Dock = DockStyle.Bottom, .Height = 44}
-            mbtnSelect = New Button With {.Text = "選択(Enter)", .Size = New Size(120, 32), .Location = New Point(180, 6)}
-            mbtnCancel = New Button With {.Text = "終了(Esc)", .Size = New Size(120, 32), .Location = New Point(308, 6)}
-            mpnlButton.Controls.AddRange(New Control() {mbtnSelect, mbtnCancel})
+            subAddControls(mpnlCond)
 
-            Me.Controls.Add(mdgvList)
-            Me.Controls.Add(mpnlCond)
-            Me.Controls.Add(mpnlButton)
-
-            AddHandler mdgvList.CellDoubleClick, AddressOf mdgvList_CellDoubleClick
-            AddHandler mbtnSelect.Click, AddressOf mbtnSelect_Click
-            AddHandler mbtnCancel.Click, AddressOf mbtnCancel_Click
             AddHandler mtxtCond1_From.TextChanged, AddressOf subCond_TextChanged
             AddHandler mtxtCond1_To.TextChanged, AddressOf subCond_TextChanged
             AddHandler mtxtCond2_From.TextChanged, AddressOf subCond_TextChanged
@@ -145,10 +102,7 @@ Namespace frmMASTER_GET
         ''' <summary>
         ''' 表示されるたびに出力を初期化し、条件行と一覧を作り直す。
         ''' </summary>
-        Protected Overrides Sub OnVisibleChanged(ByVal e As EventArgs)
-            MyBase.OnVisibleChanged(e)
-            If Not Me.Visible Then Exit Sub
-
+        Protected Overrides Sub subShow()
             mblnOutFlag = False
             mlngOutCD = 0
             mstrOutNM = ""
@@ -272,7 +226,7 @@ Namespace frmMASTER_GET
         ''' <summary>
         ''' 現在行を選択結果にして閉じる（行がなければ何もしない）。
         ''' </summary>
-        Private Sub subSelect()
+        Protected Overrides Sub subOK()
             If mdgvList.CurrentRow Is Nothing Then Exit Sub
             Dim drv As DataRowView = CType(mdgvList.CurrentRow.DataBoundItem, DataRowView)
             If drv Is Nothing Then Exit Sub
@@ -284,46 +238,25 @@ Namespace frmMASTER_GET
             Me.Close()
         End Sub
 
-        Private Sub subCancel()
+        Protected Overrides Sub subCancel()
             mblnOutFlag = False
             Me.DialogResult = DialogResult.Cancel
             Me.Close()
         End Sub
 
-        Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
-            Select Case keyData
-                Case Keys.Escape, Keys.F1
-                    subCancel()
-                    Return True
-                Case Keys.Enter
-                    If Me.ActiveControl Is mtxtCond1_From Then
-                        mtxtCond1_To.Focus()
-                    ElseIf Me.ActiveControl Is mtxtCond1_To AndAlso mblnInCond2_Flag Then
-                        mtxtCond2_From.Focus()
-                    ElseIf Me.ActiveControl Is mtxtCond2_From Then
-                        mtxtCond2_To.Focus()
-                    ElseIf Me.ActiveControl Is mtxtCond1_To OrElse Me.ActiveControl Is mtxtCond2_To Then
-                        mdgvList.Focus()
-                    ElseIf Me.ActiveControl Is mbtnCancel Then
-                        subCancel()
-                    Else
-                        subSelect()
-                    End If
-                    Return True
-            End Select
-            Return MyBase.ProcessCmdKey(msg, keyData)
-        End Function
-
-        Private Sub mdgvList_CellDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
-            If e.RowIndex >= 0 Then subSelect()
-        End Sub
-
-        Private Sub mbtnSelect_Click(ByVal sender As Object, ByVal e As EventArgs)
-            subSelect()
-        End Sub
-
-        Private Sub mbtnCancel_Click(ByVal sender As Object, ByVal e As EventArgs)
-            subCancel()
+        '概要：条件行の Enter は次の欄へ、それ以外は選択
+        Protected Overrides Sub subEnter()
+            If Me.ActiveControl Is mtxtCond1_From Then
+                mtxtCond1_To.Focus()
+            ElseIf Me.ActiveControl Is mtxtCond1_To AndAlso mblnInCond2_Flag Then
+                mtxtCond2_From.Focus()
+            ElseIf Me.ActiveControl Is mtxtCond2_From Then
+                mtxtCond2_To.Focus()
+            ElseIf Me.ActiveControl Is mtxtCond1_To OrElse Me.ActiveControl Is mtxtCond2_To Then
+                mdgvList.Focus()
+            Else
+                subOK()
+            End If
         End Sub
 
     End Class

@@ -10,7 +10,7 @@ Namespace frmSYOHN_SELECT
     ''' 店舗は mintSyohnTenpoLock で決まる（0:自店舗 1:本部(店舗0)のみ 2:自店舗＋自店舗にない本部の商品）。
     ''' </summary>
     Public Class mFrmSYOHN_SELECT
-        Inherits System.Windows.Forms.Form
+        Inherits clsCommDB.mFrmList
 
         Public Structure udtSYOHN
             Public lngCD As Long
@@ -33,75 +33,27 @@ Namespace frmSYOHN_SELECT
 
         Private mtxtKey As TextBox
         Private mbtnFind As Button
-        Private mdgvList As DataGridView
-        Private mbtnSelect As Button
-        Private mbtnCancel As Button
 
         Public Sub New()
-            Dim fntText As New Font("ＭＳ ゴシック", 12.0!, FontStyle.Regular, GraphicsUnit.Point, CType(128, Byte))
-            Dim fntLabel As New Font("MS UI Gothic", 11.25!, FontStyle.Regular, GraphicsUnit.Point, CType(128, Byte))
-
+            MyBase.New("商品検索", 640, 480, 12.0!)
             ReDim mudtOutSYOHN(0)
-
-            Me.Text = "商品検索"
-            Me.FormBorderStyle = FormBorderStyle.FixedDialog
-            Me.MaximizeBox = False
-            Me.MinimizeBox = False
-            Me.ShowInTaskbar = False
-            Me.KeyPreview = True
-            Me.StartPosition = FormStartPosition.CenterScreen
-            Me.ClientSize = New Size(640, 480)
-            Me.Font = fntLabel
 
             Dim pnlKey As New Panel With {.Dock = DockStyle.Top, .Height = 40}
             Dim lblKey As New Label With {.Text = "商品名・コード:", .Location = New Point(8, 10), .AutoSize = True}
-            mtxtKey = New TextBox With {.Location = New Point(130, 7), .Width = 360, .Font = fntText, .MaxLength = 40}
+            mtxtKey = New TextBox With {.Location = New Point(130, 7), .Width = 360, .Font = mdgvList.Font, .MaxLength = 40}
             mbtnFind = New Button With {.Text = "検索", .Location = New Point(500, 5), .Size = New Size(90, 30)}
             pnlKey.Controls.AddRange(New Control() {lblKey, mtxtKey, mbtnFind})
 
-            mdgvList = New DataGridView
-            With mdgvList
-                .Dock = DockStyle.Fill
-                .Font = fntText
-                .ReadOnly = True
-                .AllowUserToAddRows = False
-                .AllowUserToDeleteRows = False
-                .AllowUserToResizeRows = False
-                .SelectionMode = DataGridViewSelectionMode.FullRowSelect
-                .RowHeadersVisible = False
-                .AutoGenerateColumns = False
-                .StandardTab = True
-                .Columns.Add(New DataGridViewTextBoxColumn With {.Name = "CD", .DataPropertyName = "CD", .HeaderText = "商品コード", .Width = 150, _
-                                                                 .SortMode = DataGridViewColumnSortMode.NotSortable})
-                .Columns("CD").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                .Columns.Add(New DataGridViewTextBoxColumn With {.Name = "NM", .DataPropertyName = "NM", .HeaderText = "商品名", _
-                                                                 .AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill, _
-                                                                 .SortMode = DataGridViewColumnSortMode.NotSortable})
-                .Columns.Add(New DataGridViewTextBoxColumn With {.Name = "BAIKA", .DataPropertyName = "BAIKA", .Width = 110, _
-                                                                 .SortMode = DataGridViewColumnSortMode.NotSortable})
-                .Columns("BAIKA").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                .Columns("BAIKA").DefaultCellStyle.Format = "#,##0"
-            End With
+            fncAddColumn("CD", "商品コード", 150, True)
+            fncAddColumn("NM", "商品名", 100, False).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
+            fncAddColumn("BAIKA", "", 110, True).DefaultCellStyle.Format = "#,##0"
 
-            Dim pnlButton As New Panel With {.Dock = DockStyle.Bottom, .Height = 44}
-            mbtnSelect = New Button With {.Text = "選択(Enter)", .Size = New Size(120, 32), .Location = New Point(380, 6)}
-            mbtnCancel = New Button With {.Text = "終了(Esc)", .Size = New Size(120, 32), .Location = New Point(508, 6)}
-            pnlButton.Controls.AddRange(New Control() {mbtnSelect, mbtnCancel})
-
-            Me.Controls.Add(mdgvList)
-            Me.Controls.Add(pnlKey)
-            Me.Controls.Add(pnlButton)
+            subAddControls(pnlKey)
 
             AddHandler mbtnFind.Click, AddressOf mbtnFind_Click
-            AddHandler mbtnSelect.Click, AddressOf mbtnSelect_Click
-            AddHandler mbtnCancel.Click, AddressOf mbtnCancel_Click
-            AddHandler mdgvList.CellDoubleClick, AddressOf mdgvList_CellDoubleClick
         End Sub
 
-        Protected Overrides Sub OnVisibleChanged(ByVal e As EventArgs)
-            MyBase.OnVisibleChanged(e)
-            If Not Me.Visible Then Exit Sub
-
+        Protected Overrides Sub subShow()
             mblnOutFlag = False
             ReDim mudtOutSYOHN(0)
             mdgvList.MultiSelect = mblnMultiSelect
@@ -168,7 +120,7 @@ Namespace frmSYOHN_SELECT
         ''' <summary>
         ''' 選択行（複数選択でなければ現在行）を mudtOutSYOHN に入れて閉じる。
         ''' </summary>
-        Private Sub subSelect()
+        Protected Overrides Sub subOK()
             Dim lstRow As New List(Of DataGridViewRow)
 
             If mblnMultiSelect Then
@@ -191,46 +143,25 @@ Namespace frmSYOHN_SELECT
             Me.Close()
         End Sub
 
-        Private Sub subCancel()
+        Protected Overrides Sub subCancel()
             mblnOutFlag = False
             Me.DialogResult = DialogResult.Cancel
             Me.Close()
         End Sub
 
-        Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
-            Select Case keyData
-                Case Keys.Escape, Keys.F1
-                    subCancel()
-                    Return True
-                Case Keys.Enter
-                    If Me.ActiveControl Is mtxtKey OrElse Me.ActiveControl Is mbtnFind Then
-                        subList_Get()
-                        If mdgvList.Rows.Count > 0 Then mdgvList.Focus()
-                    ElseIf Me.ActiveControl Is mbtnCancel Then
-                        subCancel()
-                    Else
-                        subSelect()
-                    End If
-                    Return True
-            End Select
-            Return MyBase.ProcessCmdKey(msg, keyData)
-        End Function
+        '概要：検索欄・検索ボタンの Enter は検索、それ以外は選択
+        Protected Overrides Sub subEnter()
+            If Me.ActiveControl Is mtxtKey OrElse Me.ActiveControl Is mbtnFind Then
+                subList_Get()
+                If mdgvList.Rows.Count > 0 Then mdgvList.Focus()
+            Else
+                subOK()
+            End If
+        End Sub
 
         Private Sub mbtnFind_Click(ByVal sender As Object, ByVal e As EventArgs)
             subList_Get()
             mdgvList.Focus()
-        End Sub
-
-        Private Sub mbtnSelect_Click(ByVal sender As Object, ByVal e As EventArgs)
-            subSelect()
-        End Sub
-
-        Private Sub mbtnCancel_Click(ByVal sender As Object, ByVal e As EventArgs)
-            subCancel()
-        End Sub
-
-        Private Sub mdgvList_CellDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
-            If e.RowIndex >= 0 Then subSelect()
         End Sub
 
     End Class
