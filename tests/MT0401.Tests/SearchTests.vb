@@ -3,7 +3,7 @@ Imports Xunit
 Public Class SearchTests
 
     <Fact>
-    Public Sub StoreAndStaffSearch_ChoiceLandsInTheFieldWithItsName()
+    Public Sub StoreAndStaffSearchAndCombo_ChoiceLandsInTheFieldWithItsName()
         Using s As New Screen
             s.Answer(Screen.Choose(Of frmMASTER_GET.mfrmMASTER_GET)("3"))
             s.Press(s.Form.txtOutTenpo, Keys.Home)
@@ -14,6 +14,13 @@ Public Class SearchTests
             s.Click(s.Form.lblTantoCD)
             Assert.Equal("2", s.Form.txtTanto.Text)
             Assert.Equal("佐藤 花子", s.Form.lblTantoNM.Text)
+
+            ' A store picked in the combo fills the code and its name.
+            s.Form.cboInTenpo.SelectedIndex = 2
+            GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+                .Invoke(s.Form.cboInTenpo, New Object() {EventArgs.Empty})
+            Assert.Equal("3", s.Form.txtInTenpo.Text)
+            Assert.Equal("新宿店", s.Form.lblInTenpoNM.Text)
         End Using
     End Sub
 
