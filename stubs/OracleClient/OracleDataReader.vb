@@ -60,18 +60,6 @@ Namespace System.Data.OracleClient
             Return mintRow < mdtbRows.Rows.Count
         End Function
 
-        Public ReadOnly Property HasRows As Boolean
-            Get
-                Return mdtbRows.Rows.Count > 0
-            End Get
-        End Property
-
-        Public ReadOnly Property FieldCount As Integer
-            Get
-                Return mstrNames.Length
-            End Get
-        End Property
-
         Public Function GetName(ByVal intI As Integer) As String
             Return mstrNames(intI)
         End Function
