@@ -59,6 +59,35 @@ Public Class NewSlipTests
     End Sub
 
     <Fact>
+    Public Sub TypedSlipNumber_ConfirmationNoKeepsIt_ExistingNumberIsRefused()
+        Screen.Scalar("DELETE FROM IDOTZ WHERE DENP = 777001")
+        Screen.Scalar("INSERT INTO SNAME (KAISYA, MAIN, SUB) VALUES (1, 999, 91)")
+        Try
+            Using s As New Screen
+                Assert.Equal("", s.Form.txtDenp.Text)
+                s.Type(s.Form.txtDenp, "777001")
+                s.Press(s.Form.txtDenp, Keys.Enter)
+                s.Grid("4900000000016", "1", Nothing, Nothing, Nothing)
+                gblnIni実行chk = True
+                s.Answer(Screen.Reply(DialogResult.No))
+                s.FKey(12)
+                Assert.Equal(0, Rows(777001, "1 = 1"))
+                s.Answer(Screen.Reply(DialogResult.Yes))
+                s.FKey(12)
+                Assert.Equal(1, Rows(777001, "1 = 1"))
+
+                s.Type(s.Form.txtDenp, "777001")
+                s.Press(s.Form.txtDenp, Keys.Enter)
+                Assert.Equal("既にこの伝票はあります。 処理を中止します。", s.Messages.Last())
+                Assert.Equal(0, s.Form.mrsMEISAI.MaxMRows)
+            End Using
+        Finally
+            gblnIni実行chk = False
+            Screen.Scalar("DELETE FROM SNAME WHERE KAISYA = 1 AND MAIN = 999 AND SUB = 91")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub F3_ClearsTheLinesAndKeepsTheReservedNumber()
         Using s As New Screen
             Dim strDenp As String = s.Form.txtDenp.Text

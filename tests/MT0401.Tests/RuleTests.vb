@@ -64,6 +64,23 @@ Public Class RuleTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub LineLimit_FromTheTransferSlipLineCount()
+        Screen.Scalar("UPDATE SYSTM SET SIDENGYO = 0, IDDENGYO = 1 WHERE KAISYA = 1")
+        Try
+            Using s As New Screen
+                s.Press(s.Form.txtDDate, Keys.Enter)
+                s.Grid("4900000000016", "1", Nothing, Nothing, Nothing)
+                s.Grid("4900000000023")
+                Assert.Equal("登録は最大 1行までです。  追加出来ません。", s.Messages.Single())
+                Assert.Equal(1, s.Form.mrsMEISAI.ActiveMRowIndex)
+                Assert.Equal("", s.Form.mrsMEISAI(1, "JAN").Text)
+            End Using
+        Finally
+            Screen.Scalar("UPDATE SYSTM SET SIDENGYO = 100, IDDENGYO = 100 WHERE KAISYA = 1")
+        End Try
+    End Sub
+
     ''' <summary>Option 999/40: 0 the store's own products, 1 head office (store 0) only, 2 the store's, else head office's.</summary>
     <Fact>
     Public Sub ProductStoreRule_ByTheLockOption()

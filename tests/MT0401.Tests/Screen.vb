@@ -20,15 +20,12 @@ Friend NotInheritable Class Screen
     Private ReadOnly mForms As New List(Of Form)                      ' every form opened, in order
     Private WithEvents mTimer As New Timer With {.Interval = 40}
 
-    ' The settings files as the build left them; each screen starts from them unless told to keep
-    ' what an earlier screen wrote.
-    Private Shared ReadOnly mIni As Dictionary(Of String, Byte()) =
-        IO.Directory.GetFiles(IO.Path.Combine(Application.StartupPath, "INI")).ToDictionary(Function(p) p, AddressOf IO.File.ReadAllBytes)
-
+    ''' <summary>Each screen starts from the settings files of src\INI (copied to INI.orig), unless told
+    ''' to keep what an earlier screen wrote.</summary>
     Public Sub New(Optional ByVal blnKeepSettings As Boolean = False)
         If Not blnKeepSettings Then
-            For Each kv In mIni
-                IO.File.WriteAllBytes(kv.Key, kv.Value)
+            For Each strFile In IO.Directory.GetFiles(IO.Path.Combine(Application.StartupPath, "INI.orig"))
+                IO.File.Copy(strFile, IO.Path.Combine(Application.StartupPath, "INI", IO.Path.GetFileName(strFile)), True)
             Next
         End If
         mTimer.Start()
@@ -202,6 +199,10 @@ Friend NotInheritable Class Screen
 
     ''' <summary>A value from the database, read through the program's own connection.</summary>
     Public Shared Function Scalar(ByVal strSQL As String) As Object
+        If gobjCommDB Is Nothing Then
+            Using New Screen     ' the program makes its connection when it starts
+            End Using
+        End If
         If gobjCommDB.mcnnMate.State = ConnectionState.Closed Then gobjCommDB.mcnnMate.Open()
         Dim cmd As New OracleCommand(strSQL, gobjCommDB.mcnnMate)
         Return cmd.ExecuteScalar()
