@@ -158,79 +158,43 @@ Namespace clsIDOT
         ''' そのバラ 1～mintMB_udt_Max)。
         ''' </summary>
         Public Function FncIdotz_Insert_Syori() As Boolean
-            Dim strSQL As String = " SELECT COALESCE(MAX(SEQ), 0) + 1 AS SEQ FROM IDOTZ WHERE KAISYA = :KAISYA"
-            mobjcommDB.pfcGetSysdate()
-            Dim tran As OracleTransaction = mcnnMate.BeginTransaction()
-            Try
-                Dim cmd As New OracleCommand(strSQL, mcnnMate, tran)
-                cmd.Parameters.AddWithValue("KAISYA", mudtKey.intKAISYA)
-                Dim intSEQ As Integer = CInt(cmd.ExecuteScalar())
-
-                strSQL = fncInsertLines(tran, intSEQ, mobjcommDB.mintSYSDATE)
-                tran.Commit()
-                Return True
-            Catch ex As Exception
-                tran.Rollback()
-                subLogERR(strSQL, ex)
-                Return False
-            End Try
+            Return fncTransaction(" SELECT COALESCE(MAX(SEQ), 0) + 1 AS SEQ FROM IDOTZ WHERE KAISYA = :KAISYA",
+                Function(cmd)
+                    cmd.Parameters.AddWithValue("KAISYA", mudtKey.intKAISYA)
+                    subInsertLines(cmd, CInt(cmd.ExecuteScalar()), mobjcommDB.mintSYSDATE)
+                    Return True
+                End Function)
         End Function
 
         ''' <summary>
         ''' mudtKey (連番まで)の伝票の行を、画面の明細とバラで置き換える(削除チェックの行は除く)。
         ''' </summary>
         Public Function FncIdotz_Update_Syori() As Boolean
-            Dim strSQL As String = " SELECT MIN(INSDATE) AS INSDATE FROM IDOTZ WHERE " & fncKeyWhere(True) & C_DEL_FILTER
-            mobjcommDB.pfcGetSysdate()
-            Dim tran As OracleTransaction = mcnnMate.BeginTransaction()
-            Try
-                Dim cmd As New OracleCommand(strSQL, mcnnMate, tran)
-                subKeyParameters(cmd, True)
-                Dim objINS As Object = cmd.ExecuteScalar()
-                If objINS Is Nothing OrElse IsDBNull(objINS) Then
-                    '伝票がない(削除済)
-                    tran.Rollback()
-                    Return False
-                End If
+            Return fncTransaction(" SELECT MIN(INSDATE) AS INSDATE FROM IDOTZ WHERE " & fncKeyWhere(True) & C_DEL_FILTER,
+                Function(cmd)
+                    subKeyParameters(cmd, True)
+                    Dim objINS As Object = cmd.ExecuteScalar()
+                    If objINS Is Nothing OrElse IsDBNull(objINS) Then Return False      '伝票がない(削除済)
 
-                strSQL = " DELETE FROM IDOTZ WHERE " & fncKeyWhere(True) & C_DEL_FILTER
-                cmd.CommandText = strSQL
-                cmd.ExecuteNonQuery()
-
-                strSQL = fncInsertLines(tran, mudtKey.intSEQ, CInt(objINS))
-                tran.Commit()
-                Return True
-            Catch ex As Exception
-                tran.Rollback()
-                subLogERR(strSQL, ex)
-                Return False
-            End Try
+                    cmd.CommandText = " DELETE FROM IDOTZ WHERE " & fncKeyWhere(True) & C_DEL_FILTER
+                    cmd.ExecuteNonQuery()
+                    subInsertLines(cmd, mudtKey.intSEQ, CInt(objINS))
+                    Return True
+                End Function)
         End Function
 
         ''' <summary>
         ''' mudtKey (連番まで)の伝票を削除済にする(DELDATE = システム日付)。
         ''' </summary>
         Public Function FncIdotz_Delete_Syori() As Boolean
-            Dim strSQL As String = " UPDATE IDOTZ SET DELDATE = :SYSDATE, UPDDATE = :SYSDATE, PGMID = :PGMID" & _
-                                   " WHERE " & fncKeyWhere(True) & C_DEL_FILTER
-            mobjcommDB.pfcGetSysdate()
-            Dim tran As OracleTransaction = mcnnMate.BeginTransaction()
-            Try
-                Dim cmd As New OracleCommand(strSQL, mcnnMate, tran)
-                cmd.Parameters.AddWithValue("SYSDATE", mobjcommDB.mintSYSDATE)
-                cmd.Parameters.AddWithValue("PGMID", fncText(mstrPGMID))
-                subKeyParameters(cmd, True)
-                If cmd.ExecuteNonQuery() = 0 Then
-                    tran.Rollback()
-                    Return False
-                End If
-                tran.Commit()
-                Return True
-            Catch ex As Exception
-                tran.Rollback()
-                subLogERR(strSQL, ex)
-                Return False
-            End Try
+            Return fncTransaction(" UPDATE IDOTZ SET DELDATE = :SYSDATE, UPDDATE = :SYSDATE, PGMID = :PGMID" &
+                                  " WHERE " & fncKeyWhere(True) & C_DEL_FILTER,
+                Function(cmd)
+                    cmd.Parameters.AddWithValue("SYSDATE", mobjcommDB.mintSYSDATE)
+                    cmd.Parameters.AddWithValue("PGMID", fncText(mstrPGMID))
+                    subKeyParameters(cmd, True)
+                    Return cmd.ExecuteNonQuery() > 0
+                End Function)
         End Function
 
         ''' <summary>
@@ -262,44 +226,58 @@ Namespace clsIDOT
             Else
                 strSQL &= " AND S_DATE = :S_DATE AND DDATE = :DDATE AND DENP = :DENP AND SEQ = :SEQ"
             End If
-            mobjcommDB.pfcGetSysdate()
-            Dim tran As OracleTransaction = mcnnMate.BeginTransaction()
-            Try
-                Dim cmd As New OracleCommand(strSQL, mcnnMate, tran)
-                cmd.Parameters.AddWithValue("DENPR", intNext)
-                cmd.Parameters.AddWithValue("SYSDATE", mobjcommDB.mintSYSDATE)
-                cmd.Parameters.AddWithValue("PGMID", fncText(mstrPGMID))
-                cmd.Parameters.AddWithValue("KAISYA", mintKaisya)
-                cmd.Parameters.AddWithValue("KUBN", intKUBN)
-                cmd.Parameters.AddWithValue("TENPO", mudtKey.intTENPO)
-                If mudtKey.intSEQ = 0 Then
-                    cmd.Parameters.AddWithValue("TNMTNO", mintTNMTNO)
-                Else
-                    cmd.Parameters.AddWithValue("S_DATE", mudtKey.intS_DATE)
-                    cmd.Parameters.AddWithValue("DDATE", mudtKey.intDDATE)
-                    cmd.Parameters.AddWithValue("DENP", mudtKey.intDENP)
-                    cmd.Parameters.AddWithValue("SEQ", mudtKey.intSEQ)
-                End If
-                cmd.ExecuteNonQuery()
-                tran.Commit()
-                Return True
-            Catch ex As Exception
-                tran.Rollback()
-                subLogERR(strSQL, ex)
-                Return False
-            End Try
+            Return fncTransaction(strSQL,
+                Function(cmd)
+                    cmd.Parameters.AddWithValue("DENPR", intNext)
+                    cmd.Parameters.AddWithValue("SYSDATE", mobjcommDB.mintSYSDATE)
+                    cmd.Parameters.AddWithValue("PGMID", fncText(mstrPGMID))
+                    cmd.Parameters.AddWithValue("KAISYA", mintKaisya)
+                    cmd.Parameters.AddWithValue("KUBN", intKUBN)
+                    cmd.Parameters.AddWithValue("TENPO", mudtKey.intTENPO)
+                    If mudtKey.intSEQ = 0 Then
+                        cmd.Parameters.AddWithValue("TNMTNO", mintTNMTNO)
+                    Else
+                        cmd.Parameters.AddWithValue("S_DATE", mudtKey.intS_DATE)
+                        cmd.Parameters.AddWithValue("DDATE", mudtKey.intDDATE)
+                        cmd.Parameters.AddWithValue("DENP", mudtKey.intDENP)
+                        cmd.Parameters.AddWithValue("SEQ", mudtKey.intSEQ)
+                    End If
+                    cmd.ExecuteNonQuery()
+                    Return True
+                End Function)
         End Function
 
         '------------------------------------------------------------------------------------------
 
         ''' <summary>
-        ''' 明細 1～mintM_udt_Max(削除チェック無し)を行№ 1 から、続けてその明細のバラ(intLine が同じ)を
-        ''' BGYO = セットの行№で書く。戻値は最後の SQL(エラーログ用)。
+        ''' fncWork を 1 トランザクションで、strSQL で始まるコマンド(システム日付は取得済)で実行する。
+        ''' True なら確定、False なら取消。エラーはその時の SQL をログに出して取消し、False。
         ''' </summary>
-        Private Function fncInsertLines(ByVal tran As OracleTransaction, ByVal intSEQ As Integer, ByVal intINSDATE As Integer) As String
-            Dim strSQL As String = " INSERT INTO IDOTZ (" & C_COLUMNS & ") VALUES (" & _
-                                   ":" & C_COLUMNS.Replace(" ", "").Replace(",", ", :") & ")"
+        Private Function fncTransaction(ByVal strSQL As String, ByVal fncWork As Func(Of OracleCommand, Boolean)) As Boolean
+            mobjcommDB.pfcGetSysdate()
+            Dim tran As OracleTransaction = mcnnMate.BeginTransaction()
             Dim cmd As New OracleCommand(strSQL, mcnnMate, tran)
+            Try
+                If fncWork(cmd) Then
+                    tran.Commit()
+                    Return True
+                End If
+                tran.Rollback()
+                Return False
+            Catch ex As Exception
+                tran.Rollback()
+                subLogERR(cmd.CommandText, ex)
+                Return False
+            End Try
+        End Function
+
+        ''' <summary>
+        ''' 明細 1～mintM_udt_Max(削除チェック無し)を行№ 1 から、続けてその明細のバラ(intLine が同じ)を
+        ''' BGYO = セットの行№で、cmd で書く。
+        ''' </summary>
+        Private Sub subInsertLines(ByVal cmd As OracleCommand, ByVal intSEQ As Integer, ByVal intINSDATE As Integer)
+            cmd.CommandText = " INSERT INTO IDOTZ (" & C_COLUMNS & ") VALUES (" & _
+                              ":" & C_COLUMNS.Replace(" ", "").Replace(",", ", :") & ")"
             Dim intGYO As Integer = 0
             Dim strMEMO As String = mudtM(1).strMEMO
 
@@ -316,8 +294,7 @@ Namespace clsIDOT
                     Next
                 End If
             Next
-            Return strSQL
-        End Function
+        End Sub
 
         Private Sub subInsertLine(ByVal cmd As OracleCommand, ByVal udtM As Data_M, ByVal intSEQ As Integer, _
                                   ByVal intGYO As Integer, ByVal intBGYO As Integer, ByVal intDENPR As Integer, _

@@ -80,18 +80,9 @@ Namespace clsSYOHN
 
         '概要：mintKaisya / mintTenpo / mlngCd の商品が有るか(店舗は fnc商品_get と同じ規則)
         Public Function fncSyohn_Check() As Boolean
-            Dim strSQL As String = " SELECT COUNT(*) FROM SYOHN" & _
-                                   " WHERE KAISYA = :KAISYA AND CD = :CD AND " & fncTenpo条件()
-            Try
-                Dim cmd As New OracleCommand(strSQL, mcnnMate)
-                cmd.Parameters.AddWithValue("KAISYA", mintKaisya)
-                cmd.Parameters.AddWithValue("CD", mlngCd)
-                cmd.Parameters.AddWithValue("TENPO", fncTenpo検索(mintTenpo))
-                Return 0 < CInt(cmd.ExecuteScalar())
-            Catch ex As Exception
-                If mobjcommDB IsNot Nothing Then mobjcommDB.psbログ出力ERR("clsSYOHN", strSQL, ex)
-                Return False
-            End Try
+            Dim strSQL As String = " SELECT CD FROM SYOHN WHERE KAISYA = :KAISYA AND CD = :CD AND " & fncTenpo条件()
+            Return clsCommDB.fncRow_Get(mcnnMate, mobjcommDB, "clsSYOHN", strSQL, _
+                "KAISYA", mintKaisya, "CD", mlngCd, "TENPO", fncTenpo検索(mintTenpo)) IsNot Nothing
         End Function
 
         '概要：店舗の条件。:TENPO は fncTenpo検索 の店舗、2 の時は本部も読み指定店舗を先にする

@@ -179,14 +179,8 @@ Namespace frmMASTER_GET
                 Else
                     strSQL &= " ORDER BY CD"
                 End If
-                Try
-                    Dim cmd As New OracleCommand(strSQL, mcnnMate)
-                    cmd.Parameters.AddWithValue("KAISYA", mintInKaisya)
-                    Dim da As New OracleDataAdapter(cmd)
-                    da.Fill(mdtbList)
-                Catch ex As Exception
-                    If mobjCmn IsNot Nothing Then mobjCmn.psbログ出力ERR(mobjCmn.mstrPGMID, strSQL, ex)
-                End Try
+                clsCommDB.fncFill(mcnnMate, mobjCmn, If(mobjCmn Is Nothing, "", mobjCmn.mstrPGMID), strSQL, mdtbList, _
+                                  "KAISYA", mintInKaisya)
             End If
 
             mdgvList.DataSource = mdtbList.DefaultView

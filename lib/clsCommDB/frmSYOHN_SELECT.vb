@@ -73,7 +73,7 @@ Namespace frmSYOHN_SELECT
         Private Sub subList_Get()
             Dim strSQL As String = ""
             Dim dtb As New DataTable
-            Dim cmd As New OracleCommand
+            Dim lstParams As New List(Of Object) From {"KAISYA", mintInKaisya}
 
             strSQL &= " SELECT A.CD, A.NM"
             If mblnTaxMode Then
@@ -83,7 +83,6 @@ Namespace frmSYOHN_SELECT
             End If
             strSQL &= " FROM SYOHN A"
             strSQL &= " WHERE A.KAISYA = :KAISYA"
-            cmd.Parameters.AddWithValue("KAISYA", mintInKaisya)
             Select Case mintSyohnTenpoLock
                 Case 1
                     strSQL &= " AND A.TENPO = 0"
@@ -91,28 +90,19 @@ Namespace frmSYOHN_SELECT
                     strSQL &= " AND (A.TENPO = :TENPO"
                     strSQL &= "  OR (A.TENPO = 0 AND NOT EXISTS (SELECT B.CD FROM SYOHN B"
                     strSQL &= "      WHERE B.KAISYA = A.KAISYA AND B.TENPO = :TENPO2 AND B.CD = A.CD)))"
-                    cmd.Parameters.AddWithValue("TENPO", mintInTENPO)
-                    cmd.Parameters.AddWithValue("TENPO2", mintInTENPO)
+                    lstParams.AddRange({"TENPO", mintInTENPO, "TENPO2", mintInTENPO})
                 Case Else
                     strSQL &= " AND A.TENPO = :TENPO"
-                    cmd.Parameters.AddWithValue("TENPO", mintInTENPO)
+                    lstParams.AddRange({"TENPO", mintInTENPO})
             End Select
             strSQL &= " AND A.DELDATE = 0"
             If mtxtKey.Text.Trim <> "" Then
                 strSQL &= " AND (A.NM LIKE :KEY OR CAST(A.CD AS VARCHAR(20)) LIKE :KEY2)"
-                cmd.Parameters.AddWithValue("KEY", "%" & mtxtKey.Text.Trim & "%")
-                cmd.Parameters.AddWithValue("KEY2", "%" & mtxtKey.Text.Trim & "%")
+                lstParams.AddRange({"KEY", "%" & mtxtKey.Text.Trim & "%", "KEY2", "%" & mtxtKey.Text.Trim & "%"})
             End If
             strSQL &= " ORDER BY A.CD"
 
-            Try
-                cmd.CommandText = strSQL
-                cmd.Connection = CommDB.mcnnMate
-                Dim da As New OracleDataAdapter(cmd)
-                da.Fill(dtb)
-            Catch ex As Exception
-                If CommDB IsNot Nothing Then CommDB.psbログ出力ERR(CommDB.mstrPGMID, strSQL, ex)
-            End Try
+            clsCommDB.fncFill(CommDB.mcnnMate, CommDB, CommDB.mstrPGMID, strSQL, dtb, lstParams.ToArray())
 
             mdgvList.DataSource = dtb
         End Sub
