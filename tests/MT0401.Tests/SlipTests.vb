@@ -31,7 +31,7 @@ Public Class SlipTests
             s.FKey(12)
 
             Assert.Equal(1, Lines(intDenp, "BGYO = 0"))
-            Assert.Equal(1, Lines(intDenp, "GYO = 1 AND KOSU = 7 AND DKEI = 560"))
+            Assert.Equal(1, Lines(intDenp, "GYO = 1 AND KOSU = -7 AND DKEI = -560"))
             Assert.True(s.Form.txtDenp.Enabled)
         End Using
     End Sub
@@ -56,8 +56,15 @@ Public Class SlipTests
         Using s As New Screen
             Dim intDenp As Integer = s.Register("4900000000030", "4")
             s.FKey(7)
-            s.Answer(Screen.Choose(Of frmDENP_GET.mFrmDENP_GET)(intDenp.ToString))
+            Dim strRow As String = ""
+            s.Answer(Screen.Dialog(Of frmDENP_GET.mFrmDENP_GET)(
+                Sub(f)
+                    strRow = String.Join(" ", Screen.Controls(Of DataGridView)(f).First().Rows.Cast(Of DataGridViewRow)() _
+                        .Select(Function(r) String.Join(" ", r.Cells.Cast(Of DataGridViewCell)().Select(Function(c) c.FormattedValue))))
+                    Screen.Choose(Of frmDENP_GET.mFrmDENP_GET)(intDenp.ToString)(f)
+                End Sub))
             s.FKey(11)
+            Assert.Contains(" " & intDenp & " 山田 太郎 1 4 200 400 ", strRow & " ")
             Assert.Equal(intDenp.ToString, s.Form.txtDenp.Text)
             Assert.Equal("2", s.Form.txtInTenpo.Text)
             Assert.Equal("紙コップ", s.Form.mrsMEISAI(0, "JAN_NM").Text)
