@@ -301,8 +301,8 @@ Partial Public Class frmMT0401
     End Function
     ''' <summary>
     ''' This selects the one slip held in gobjIDOTZ.mudtKey, so that key must be set before the
-    ''' call. There is no DENPR or terminal filter. SYOHN is always joined on the slip's own store,
-    ''' whatever gintSyohnTenpoLock is.
+    ''' call. There is no DENPR or terminal filter. SYOHN is joined on store 0 when
+    ''' gintSyohnTenpoLock is 1, else on the slip's own store.
     ''' </summary>
     Private Function fncMakeNowSQL(ByVal intKUBN As Integer) As String
         Dim strReturn As String = ""
@@ -342,7 +342,11 @@ Partial Public Class frmMT0401
             strReturn &= "  AND A.DENP   = " & .mudtKey.intDENP
         End With
         strReturn &= "  AND A.KAISYA = B.KAISYA(+)"
-        strReturn &= "  AND A.TENPO  = B.TENPO(+)"
+        If gintSyohnTenpoLock = 1 Then
+            strReturn &= "  AND 0 = B.TENPO(+)"
+        Else
+            strReturn &= "  AND A.TENPO  = B.TENPO(+)"
+        End If
         strReturn &= "  AND A.JAN    = B.CD(+)"
         strReturn &= "  AND A.KAISYA = C.KAISYA(+)"
         strReturn &= "  AND A.TENPO = C.CD(+)"

@@ -501,6 +501,7 @@ Partial Public Class frmMT0401
             Case Else
                 strMsg = gstrMsg税区分不正
         End Select
+        If strMsg <> "" Then Return strMsg
 
         ' The master prices are kept so that a later edit back to the same unit price reuses the
         ' master's tax-included amount instead of recalculating it.

@@ -113,13 +113,12 @@ Public Class rptMT0401
 	Private Sub GroupFooter4_BeforePrint(ByVal sender As Object, ByVal e As System.EventArgs) Handles GroupFooter4.BeforePrint
         With Me
             If gbln数量小数桁 = True Then
-                ' Slip totals print negated, e.g. a summed quantity of 12.5 shows as -12.50.
-                .txtTKOSU.Text = Format(CDec(Me.txtSumKOSU.Text) * -1, "#,###,###,##0.00")
+                .txtTKOSU.Text = Format(CDec(Me.txtSumKOSU.Text), "#,###,###,##0.00")
             Else
-                .txtTKOSU.Text = Format(CDec(Me.txtSumKOSU.Text) * -1, "#,###,###,##0")
+                .txtTKOSU.Text = Format(CDec(Me.txtSumKOSU.Text), "#,###,###,##0")
             End If
-            .txtTDKEI.Text = Format(CDec(Me.txtSumDKEI.Text) * -1, "#,###,###,##0")
-            .txtTUKEI.Text = Format(CDec(Me.txtSumUKEI.Text) * -1, "#,###,###,##0")
+            .txtTDKEI.Text = Format(CDec(Me.txtSumDKEI.Text), "#,###,###,##0")
+            .txtTUKEI.Text = Format(CDec(Me.txtSumUKEI.Text), "#,###,###,##0")
         End With
     End Sub
 End Class

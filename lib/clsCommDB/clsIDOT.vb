@@ -7,7 +7,6 @@ Namespace clsIDOT
     ''' 1伝票は キー(会社,処理日付,店舗,区分,伝票日付,伝票番号)と連番(SEQ)で決まり、
     ''' 明細行(GYO, BGYO = 0)とセット商品のバラ行(BGYO = セットの行№)を持つ。
     ''' 削除は DELDATE に削除日を入れる。読込はすべて DELDATE が 0 か 99999999 の行だけを見る。
-    ''' 数量と金額計(KOSU, DKEI, DKEIS, UKEI, UKEIS)は出荷店舗から出る向き(マイナス)で書き、読込で戻す。
     ''' </summary>
     Public Class ClsIDOT
 
@@ -321,15 +320,15 @@ Namespace clsIDOT
                 .AddWithValue("MKUBN", udtM.intMKUBN)
                 .AddWithValue("ITAK", udtM.intITAK)
                 .AddWithValue("TAXKUBN", udtM.intTAXKUBN)
-                .AddWithValue("KOSU", -udtM.decKOSU)
+                .AddWithValue("KOSU", udtM.decKOSU)
                 .AddWithValue("DKIN", udtM.decDKIN)
                 .AddWithValue("DKINS", udtM.decDKINS)
                 .AddWithValue("UKIN", udtM.decUKIN)
                 .AddWithValue("UKINS", udtM.decUKINS)
-                .AddWithValue("DKEI", -udtM.decDKEI)
-                .AddWithValue("DKEIS", -udtM.decDKEIS)
-                .AddWithValue("UKEI", -udtM.decUKEI)
-                .AddWithValue("UKEIS", -udtM.decUKEIS)
+                .AddWithValue("DKEI", udtM.decDKEI)
+                .AddWithValue("DKEIS", udtM.decDKEIS)
+                .AddWithValue("UKEI", udtM.decUKEI)
+                .AddWithValue("UKEIS", udtM.decUKEIS)
                 .AddWithValue("FRKUBN", udtM.intFRKUBN)
                 .AddWithValue("SKUBN", udtM.intSKUBN)
                 .AddWithValue("ZKOSIN", udtM.intZKOSIN)
@@ -364,15 +363,15 @@ Namespace clsIDOT
                 .intMKUBN = CInt(rdr("MKUBN"))
                 .intITAK = CInt(rdr("ITAK"))
                 .intTAXKUBN = CInt(rdr("TAXKUBN"))
-                .decKOSU = -CDec(rdr("KOSU"))
+                .decKOSU = CDec(rdr("KOSU"))
                 .decDKIN = CDec(rdr("DKIN"))
                 .decDKINS = CDec(rdr("DKINS"))
                 .decUKIN = CDec(rdr("UKIN"))
                 .decUKINS = CDec(rdr("UKINS"))
-                .decDKEI = -CDec(rdr("DKEI"))
-                .decDKEIS = -CDec(rdr("DKEIS"))
-                .decUKEI = -CDec(rdr("UKEI"))
-                .decUKEIS = -CDec(rdr("UKEIS"))
+                .decDKEI = CDec(rdr("DKEI"))
+                .decDKEIS = CDec(rdr("DKEIS"))
+                .decUKEI = CDec(rdr("UKEI"))
+                .decUKEIS = CDec(rdr("UKEIS"))
                 .intFRKUBN = CInt(rdr("FRKUBN"))
                 .intSKUBN = CInt(rdr("SKUBN"))
                 .intZKOSIN = CInt(rdr("ZKOSIN"))

@@ -85,7 +85,7 @@ Namespace frmDENP_GET
         '条件に合う伝票を一覧に読む
         Private Sub subList_Get()
             Dim strSQL As String = " SELECT S_DATE, TENPO, KUBN, ATEN, DDATE, DENP, SEQ, MIN(TANTO) AS TANTO," & _
-                                   " COUNT(*) AS GYOSU, -SUM(KOSU) AS KOSU, -SUM(DKEI) AS DKEI, -SUM(UKEI) AS UKEI" & _
+                                   " COUNT(*) AS GYOSU, SUM(KOSU) AS KOSU, SUM(DKEI) AS DKEI, SUM(UKEI) AS UKEI" & _
                                    " FROM IDOTZ WHERE KAISYA = :KAISYA AND KUBN = :KUBN AND BGYO = 0" & _
                                    " AND (DELDATE = 0 OR DELDATE = 99999999)"
             If gintIn処理日付 <> 0 Then strSQL &= " AND S_DATE = :S_DATE"

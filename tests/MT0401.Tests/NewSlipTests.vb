@@ -24,11 +24,10 @@ Public Class NewSlipTests
             Assert.Empty(s.Messages)
             Assert.Equal(3, Rows(intDenp, "BGYO = 0"))
             ' The department line's tax-included unit prices come from the tax master (10 %).
-            Assert.Equal(1, Rows(intDenp, "GYO = 2 AND JAN = 0 AND BUMON = 20 AND DKINS = 110 AND UKINS = 165 AND DKEI = -200"))
-            ' The set is expanded into its components: 2 apple and 1 orange juice per set. Quantities
-            ' and amounts are stored as goods leaving the shipping store (negative).
-            Assert.Equal(1, Rows(intDenp, "GYO = 3 AND BGYO = 1 AND JAN = 4900000000016 AND KOSU = -2"))
-            Assert.Equal(1, Rows(intDenp, "GYO = 3 AND BGYO = 2 AND JAN = 4900000000023 AND KOSU = -1"))
+            Assert.Equal(1, Rows(intDenp, "GYO = 2 AND JAN = 0 AND BUMON = 20 AND DKINS = 110 AND UKINS = 165 AND DKEI = 200"))
+            ' The set is expanded into its components: 2 apple and 1 orange juice per set.
+            Assert.Equal(1, Rows(intDenp, "GYO = 3 AND BGYO = 1 AND JAN = 4900000000016 AND KOSU = 2"))
+            Assert.Equal(1, Rows(intDenp, "GYO = 3 AND BGYO = 2 AND JAN = 4900000000023 AND KOSU = 1"))
             Assert.Equal(5, Rows(intDenp, "TANTO = 1 AND TENPO = 1 AND ATEN = 2 AND DENPR = 1 AND TNMTNO = 1"))
             Assert.Equal((intDenp + 1).ToString, s.Form.txtDenp.Text)
             Assert.Equal(0, s.Form.mrsMEISAI.MaxMRows)

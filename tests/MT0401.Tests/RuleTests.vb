@@ -47,6 +47,22 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub ProductTaxClassOutsideTheRules_IsRefusedOnTheLine()
+        Screen.Scalar("UPDATE SYOHN SET SIRTAX = 3 WHERE KAISYA = 1 AND CD = 4900000000030")
+        Try
+            Using s As New Screen
+                s.Press(s.Form.txtDDate, Keys.Enter)
+                s.Grid("4900000000030")
+                Assert.Equal({"税区分 不正"}, s.Messages)
+                Assert.Equal("JAN", s.Form.mrsMEISAI.ActiveCellKey)
+                Assert.Equal(1, s.Form.mrsMEISAI.MaxMRows)
+            End Using
+        Finally
+            Screen.Scalar("UPDATE SYOHN SET SIRTAX = 0 WHERE KAISYA = 1 AND CD = 4900000000030")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub SetProduct_WithoutComponentsOrWithAMissingOne_IsRefused()
         Screen.Scalar("DELETE FROM SETMF WHERE CD IN (4900000000115, 4900000000122)")
         Using s As New Screen

@@ -31,7 +31,7 @@ Public Class SlipTests
             s.FKey(12)
 
             Assert.Equal(1, Lines(intDenp, "BGYO = 0"))
-            Assert.Equal(1, Lines(intDenp, "GYO = 1 AND KOSU = -7 AND DKEI = -560"))
+            Assert.Equal(1, Lines(intDenp, "GYO = 1 AND KOSU = 7 AND DKEI = 560"))
             Assert.True(s.Form.txtDenp.Enabled)
         End Using
     End Sub
