@@ -57,6 +57,8 @@ Public Class frmEosCode
         Catch ex As Exception
             ' On failure the error is logged, and any rows already read stay listed and counted.
             gobjCommDB.psbログ出力ERR(gstrPGMID, strSQL, Nothing)
+        Finally
+            If rd IsNot Nothing Then rd.Close()
         End Try
         ' With exactly one row the code is kept so the caller can skip showing the dialog; with
         ' zero or several rows gstrJan keeps its earlier value.

@@ -619,7 +619,6 @@ Partial Public Class frmMT0401
         ' order as the table rows.
         txtOutTenpo.Text = gdtbTENPO.Rows(cboOutTenpo.SelectedIndex).Item("CD").ToString
         lblOutTenpoNM.Text = gdtbTENPO.Rows(cboOutTenpo.SelectedIndex).Item("NM").ToString
-        cboOutTenpo.Width -= lblOutTenpoNM.Width           '幅を小さく
         txtInTenpo.Focus()
     End Sub
 
@@ -635,7 +634,6 @@ Partial Public Class frmMT0401
     Private Sub cboInTenpo_SelectionChangeCommitted(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboInTenpo.SelectionChangeCommitted
         txtInTenpo.Text = gdtbTENPO.Rows(cboInTenpo.SelectedIndex).Item("CD").ToString
         lblInTenpoNM.Text = gdtbTENPO.Rows(cboInTenpo.SelectedIndex).Item("NM").ToString
-        cboInTenpo.Width -= lblInTenpoNM.Width           '幅を小さく
         txtTanto.Focus()
     End Sub
 
@@ -651,7 +649,6 @@ Partial Public Class frmMT0401
     Private Sub cboTanto_SelectionChangeCommitted(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboTanto.SelectionChangeCommitted
         txtTanto.Text = gdtbTANTO.Rows(cboTanto.SelectedIndex).Item("CD").ToString
         lblTantoNM.Text = gdtbTANTO.Rows(cboTanto.SelectedIndex).Item("NM").ToString
-        cboTanto.Width -= lblTantoNM.Width           '幅を小さく
         txtBiko.Focus()
     End Sub
 

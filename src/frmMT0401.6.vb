@@ -54,7 +54,7 @@ Partial Public Class frmMT0401
                 ' Only a positive code is looked up. Status 1 takes the JAN directly, status 0
                 ' reports that the code is missing, and any other status opens the dialog, where
                 ' only Yes takes its JAN.
-                If mrsMEISAI.ActiveCellKey = "JAN" AndAlso CLng(mrsMEISAI.ActiveCell.Text) > 0 Then
+                If mrsMEISAI.ActiveCellKey = "JAN" AndAlso fncCheck_CLng(mrsMEISAI.ActiveCell.Text) > 0 Then
                     objEOS = New frmEosCode
                     intStatus = 0
                     intStatus = objEOS.GetJanFromEosCode(CLng(mrsMEISAI.ActiveCell.Text), fncCheck_CInt(CType(Me.txtOutTenpo, TextBox).Text), 0)
@@ -109,6 +109,7 @@ Partial Public Class frmMT0401
                         mrsMEISAI.ActiveCellKey = "KOSU"
                         e.Handled = True
                     End If
+                    frmS.Dispose()
                 End If
 
                 If mrsMEISAI.ActiveCellKey = "BUMON" Then
@@ -128,7 +129,7 @@ Partial Public Class frmMT0401
                 If mrsMEISAI.ActiveCellKey = "JAN" Then
 
                     ' On failure, the cell keeps its value and only a message is shown.
-                    If CLng(mrsMEISAI.ActiveCell.Text) > 0 Then
+                    If fncCheck_CLng(mrsMEISAI.ActiveCell.Text) > 0 Then
                         gobj共通JAN.mlngInJAN = CLng(mrsMEISAI.ActiveCell.Text)
                         If gobj共通JAN.fncＪＡＮ_Chk_Add() = True Then
                             mrsMEISAI.ActiveCell.Text = gobj共通JAN.mlngOutJAN.ToString
@@ -186,6 +187,7 @@ Partial Public Class frmMT0401
                 mrsMEISAI.ActiveCellKey = "KOSU"
 
             End If
+            frmS.Dispose()
         End If
 
         If 0 < Me.mrsMEISAI.MaxMRows AndAlso mrsMEISAI.ActiveCellKey = "BUMON" Then

@@ -135,8 +135,8 @@ Module modMyMF_IndexGet
     End Function
 
     ''' <summary>
-    ''' Because dtbtable is ByRef, the caller's variable receives the sorted copy. The old table is
-    ''' emptied, so any other holder of it sees no rows.
+    ''' The rows are put back into the same table in NM order, so a combo box already bound to it
+    ''' keeps its items.
     ''' </summary>
     Private Sub SubCboBox_Sort(ByRef dtbtable As DataTable)
         Dim dtvtable As DataView
@@ -157,7 +157,7 @@ Module modMyMF_IndexGet
         Next
 
         dtbtable.Clear()
-        dtbtable = dtwtable
+        dtbtable.Merge(dtwtable)
     End Sub
 
 End Module

@@ -40,6 +40,8 @@ Public Class RuleTests
             Assert.False(fncCheckJAN_Tool("490000000001", True))
 
             s.Press(s.Form.txtDDate, Keys.Enter)
+            s.Press(Screen.Controls(Of TextBox)(s.Form.mrsMEISAI).First(), Keys.End)    ' an empty cell stays empty
+            Assert.Equal("", s.Form.mrsMEISAI.ActiveCell.Text)
             s.Form.mrsMEISAI.ActiveCell.Text = "490000000001"
             s.Press(Screen.Controls(Of TextBox)(s.Form.mrsMEISAI).First(), Keys.End)
             Assert.Equal("4900000000016", s.Form.mrsMEISAI.ActiveCell.Text)

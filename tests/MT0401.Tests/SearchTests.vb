@@ -15,12 +15,21 @@ Public Class SearchTests
             Assert.Equal("2", s.Form.txtTanto.Text)
             Assert.Equal("佐藤 花子", s.Form.lblTantoNM.Text)
 
-            ' A store picked in the combo fills the code and its name.
-            s.Form.cboInTenpo.SelectedIndex = 2
-            GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
-                .Invoke(s.Form.cboInTenpo, New Object() {EventArgs.Empty})
+            ' A store or staff picked in a combo's open list fills the code and its name; the combo has
+            ' its width back once the list is closed.
+            For Each pick In {Tuple.Create(s.Form.cboOutTenpo, 1), Tuple.Create(s.Form.cboInTenpo, 2), Tuple.Create(s.Form.cboTanto, 0)}
+                Dim intWidth As Integer = pick.Item1.Width
+                For Each strEvent In {"OnDropDown", "OnSelectionChangeCommitted", "OnDropDownClosed"}
+                    If strEvent = "OnSelectionChangeCommitted" Then pick.Item1.SelectedIndex = pick.Item2
+                    GetType(ComboBox).GetMethod(strEvent, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+                        .Invoke(pick.Item1, New Object() {EventArgs.Empty})
+                Next
+                Assert.Equal(intWidth, pick.Item1.Width)
+            Next
+            Assert.Equal("2", s.Form.txtOutTenpo.Text)
             Assert.Equal("3", s.Form.txtInTenpo.Text)
             Assert.Equal("新宿店", s.Form.lblInTenpoNM.Text)
+            Assert.Equal("山田 太郎", s.Form.lblTantoNM.Text)
         End Using
     End Sub
 
@@ -52,6 +61,8 @@ Public Class SearchTests
         Using s As New Screen
             s.Press(s.Form.txtDDate, Keys.Enter)
             Dim edit As TextBox = Screen.Controls(Of TextBox)(s.Form.mrsMEISAI).First()
+            s.Press(edit, Keys.Add)     ' an empty cell looks nothing up
+            Assert.Equal("", s.Form.mrsMEISAI(0, "EOS").Text)
             s.Form.mrsMEISAI.ActiveCell.Text = "1001"
             s.Press(edit, Keys.Add)
             Assert.Equal("4900000000016", s.Form.mrsMEISAI(0, "JAN").Text)

@@ -22,4 +22,19 @@ Public Class StartTests
         Assert.True(File.GetLastWriteTime(strIni) > New Date(2001, 1, 1))
     End Sub
 
+    ''' <summary>Option 999/101 = 1: the store list in name order; loaded again, it stays in the combos bound to it.</summary>
+    <Fact>
+    Public Sub StoreListByName_LoadedAgain_StaysInTheCombos()
+        Screen.Scalar("INSERT INTO SNAME (KAISYA, MAIN, SUB, VALUE1) VALUES (1, 999, 101, 1)")
+        Try
+            Using s As New Screen
+                subMF_Index_Get_Tenpo(Nothing)
+                Assert.Equal({"新宿店", "本店", "渋谷店"}, s.Form.cboOutTenpo.Items.Cast(Of DataRowView)().Select(Function(r) r("NM").ToString))
+                Assert.Equal(3, s.Form.cboInTenpo.Items.Count)
+            End Using
+        Finally
+            Screen.Scalar("DELETE FROM SNAME WHERE KAISYA = 1 AND MAIN = 999 AND SUB = 101")
+        End Try
+    End Sub
+
 End Class
