@@ -7,7 +7,7 @@ Partial Public Class frmMT0401
     '========================================================================================
     '   モジュール変数：共通（フォームモジュール）
     '========================================================================================
-    Private mblnFkeyUse(24) As Boolean          'Fキー使用可／不可フラグ
+    Private mblnFkeyUse(C_MAX_Fkey) As Boolean          'Fキー使用可／不可フラグ
 
     ''' <summary>
     ''' The upper bound is 9, so this holds ten controls, index 0 to 9.

@@ -256,7 +256,7 @@ Partial Public Class frmMT0401
     Private Sub subFkey_Function()
         Dim i As Integer
         ' mblnFkeyUse must reach index 24.
-        For i = 1 To 24
+        For i = 1 To C_MAX_Fkey
             CntFP.mcntFPintF_FUNC(i) = mblnFkeyUse(i)
         Next
         CntFP.cntsubFP_Disp(1)
@@ -322,12 +322,12 @@ Partial Public Class frmMT0401
                 .lblTantoNM.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
             End With
 
-            mblnFkeyUse(1) = True
-            mblnFkeyUse(3) = True
-            mblnFkeyUse(6) = True
-            mblnFkeyUse(7) = True
-            mblnFkeyUse(8) = True
-            mblnFkeyUse(9) = True
+            mblnFkeyUse(F終了) = True
+            mblnFkeyUse(F中止) = True
+            mblnFkeyUse(F新規) = True
+            mblnFkeyUse(F変更) = True
+            mblnFkeyUse(F削除) = True
+            mblnFkeyUse(F印刷) = True
             ' Search is offered only in change and delete mode; execute stays off until
             ' sub処理区分Fkey設定 turns it on.
             If genmMode = 処理Mode.新規 Then
@@ -513,12 +513,12 @@ Partial Public Class frmMT0401
         Select Case enmMode
 
             Case 処理Mode.新規
-                mblnFkeyUse(1) = False
-                mblnFkeyUse(3) = True
-                mblnFkeyUse(6) = False
-                mblnFkeyUse(7) = False
-                mblnFkeyUse(8) = False
-                mblnFkeyUse(9) = False
+                mblnFkeyUse(F終了) = False
+                mblnFkeyUse(F中止) = True
+                mblnFkeyUse(F新規) = False
+                mblnFkeyUse(F変更) = False
+                mblnFkeyUse(F削除) = False
+                mblnFkeyUse(F印刷) = False
                 mblnFkeyUse(F検索) = False
 
                 mblnFkeyUse(F実行) = True
@@ -526,12 +526,12 @@ Partial Public Class frmMT0401
                 mblnFkeyUse(F設定) = False
 
             Case 処理Mode.変更, 処理Mode.削除
-                mblnFkeyUse(1) = False
-                mblnFkeyUse(3) = True
-                mblnFkeyUse(6) = False
-                mblnFkeyUse(7) = False
-                mblnFkeyUse(8) = False
-                mblnFkeyUse(9) = True
+                mblnFkeyUse(F終了) = False
+                mblnFkeyUse(F中止) = True
+                mblnFkeyUse(F新規) = False
+                mblnFkeyUse(F変更) = False
+                mblnFkeyUse(F削除) = False
+                mblnFkeyUse(F印刷) = True
 
                 mblnFkeyUse(F検索) = False
 
@@ -623,7 +623,7 @@ Partial Public Class frmMT0401
 
         Else
             Select Case intI
-                Case 1, 3, F担当
+                Case F終了, F中止, F担当
                     NnsTextBox.NnsTextBox.NnsExitCheckSh = False
                     mblnChk_Cancel = True
 
@@ -634,9 +634,9 @@ Partial Public Class frmMT0401
     Private Sub CntFP_cntFkey_Down(ByVal e As Integer) Handles CntFP.cntFkey_Down
 
         Select Case e
-            Case 1 ' 終了
+            Case F終了
                 Me.Close()
-            Case 3
+            Case F中止
                 sub画面初期化(False)
                 CntFP.mcntFPstrMsg = ""
                 CntFP.cntsubFP_Disp(5)
@@ -645,7 +645,7 @@ Partial Public Class frmMT0401
                 End If
                 subSetFocus_KeyControl()
 
-            Case 6
+            Case F新規
                 subInit_KeyControl(True)
                 If gbln伝票番号入力 Then
                     Me.txtDenp.Text = ""
@@ -659,7 +659,7 @@ Partial Public Class frmMT0401
 
                 subSetFocus_KeyControl()
 
-            Case 7
+            Case F変更
                 'PassCheckCode
                 Dim fPassW As FrmPassWard.frmPassW = Nothing
                 ' The password dialog appears only when a change password is set; OrElse keeps
@@ -675,7 +675,7 @@ Partial Public Class frmMT0401
                     Me.subFkey_Function()
                     subSetFocus_KeyControl()
                 End If
-            Case 8
+            Case F削除
                 'PassCheckCode
                 Dim fPassW As FrmPassWard.frmPassW = Nothing
                 If gintIni伝票変更Pass > 0 Then
@@ -689,7 +689,7 @@ Partial Public Class frmMT0401
                     Me.subFkey_Function()
                     subSetFocus_KeyControl()
                 End If
-            Case 9
+            Case F印刷
                 Dim strPrintSQL As String
                 Dim intKbn As Integer
 
@@ -733,7 +733,7 @@ Partial Public Class frmMT0401
                         subSetFocus_KeyControl()
                     End If
                 End If
-            Case 12 ' F12
+            Case F実行
                 ' Guards against re-entry while the execute step is running; cleared after every
                 ' run.
                 If Me.mblnDoubleAction Then Exit Sub
@@ -763,7 +763,7 @@ Partial Public Class frmMT0401
                 fnc検索ByMasterGet(-14, Nothing)
                 CntFP.cntsubFP_Disp(1)
 
-            Case 15 ' F15
+            Case F印刷ｸﾘｱ
                 Dim dlgres As DialogResult
                 ' The default button is No, so Enter alone does not clear the print flags.
                 dlgres = MessageBox.Show( _

@@ -5,7 +5,7 @@ Imports MT0401.modMyTool
 ''' gudt項目Data(9).
 ''' </summary>
 Public Class frmMT0401_設定
-    Private Fkey(24) As Boolean
+    Private Fkey(C_MAX_Fkey) As Boolean
     ''' <summary>
     ''' Arrays are used only at indexes 2 to 9, which line up with gudt項目Data; each holds the
     ''' control numbered one higher. Indexes 0 and 1 stay Nothing.
@@ -97,12 +97,12 @@ Public Class frmMT0401_設定
         Me.CntFP.mcntFPcolBColor(F実行) = System.Drawing.Color.WhiteSmoke
         Me.CntFP.mcntFPcolFColor(F実行) = System.Drawing.Color.DarkGreen
         'Fキーのデフォルトの状態を保存
-        For intI = 1 To 24
+        For intI = 1 To C_MAX_Fkey
             ' Keeps the enabled state of keys 1 to 24 as set just above.
             Fkey(intI) = Me.CntFP.mcntFPintF_FUNC(intI)
         Next
 
-        Me.CntFP.cntsubFP_Disp(F終了)
+        Me.CntFP.cntsubFP_Disp(1)
 
         Call Me.sub処理開始()
 
