@@ -12,7 +12,7 @@ Partial Public Class frmMT0401
     ''' <summary>
     ''' The upper bound is 9, so this holds ten controls, index 0 to 9.
     ''' </summary>
-    Private mctrlKey(9) As Control              'Fキー使用対象Ctrlオブジェクト
+    Private mctrlKey(C_MAX_項目) As Control              'Fキー使用対象Ctrlオブジェクト
 
     ''' <summary>
     ''' Starts at 0, so the screen is in edit mode until this is set to 1.

@@ -406,14 +406,14 @@ Partial Public Class frmMT0401
             .txtDDate.Tag = modMT0401.KeyCtrl.伝票日付
             .txtDenp.Tag = modMT0401.KeyCtrl.伝票番号
 
-            mctrlKey(2) = .chkPrint
-            mctrlKey(3) = .txtOutTenpo
-            mctrlKey(4) = .txtInTenpo
-            mctrlKey(5) = .txtTanto
-            mctrlKey(6) = .txtBiko
-            mctrlKey(7) = .txtSDate
-            mctrlKey(8) = .txtDDate
-            mctrlKey(9) = .txtDenp
+            mctrlKey(KeyCtrl.伝票印刷) = .chkPrint
+            mctrlKey(KeyCtrl.出荷店舗) = .txtOutTenpo
+            mctrlKey(KeyCtrl.入荷店舗) = .txtInTenpo
+            mctrlKey(KeyCtrl.担当者) = .txtTanto
+            mctrlKey(KeyCtrl.備考) = .txtBiko
+            mctrlKey(KeyCtrl.処理日付) = .txtSDate
+            mctrlKey(KeyCtrl.伝票日付) = .txtDDate
+            mctrlKey(KeyCtrl.伝票番号) = .txtDenp
         End With
 
     End Sub
@@ -633,21 +633,21 @@ Partial Public Class frmMT0401
         Dim strData() As String
 
         strData = Split(mXml画面定義.Xml伝票印刷, ",")
-        sub各項目定義変換処理(strData, 2)
+        sub各項目定義変換処理(strData, KeyCtrl.伝票印刷)
         strData = Split(mXml画面定義.Xml出荷店舗, ",")
-        sub各項目定義変換処理(strData, 3)
+        sub各項目定義変換処理(strData, KeyCtrl.出荷店舗)
         strData = Split(mXml画面定義.Xml入荷店舗, ",")
-        sub各項目定義変換処理(strData, 4)
+        sub各項目定義変換処理(strData, KeyCtrl.入荷店舗)
         strData = Split(mXml画面定義.Xml担当者, ",")
-        sub各項目定義変換処理(strData, 5)
+        sub各項目定義変換処理(strData, KeyCtrl.担当者)
         strData = Split(mXml画面定義.Xml備考, ",")
-        sub各項目定義変換処理(strData, 6)
+        sub各項目定義変換処理(strData, KeyCtrl.備考)
         strData = Split(mXml画面定義.Xml処理日付, ",")
-        sub各項目定義変換処理(strData, 7)
+        sub各項目定義変換処理(strData, KeyCtrl.処理日付)
         strData = Split(mXml画面定義.Xml伝票日付, ",")
-        sub各項目定義変換処理(strData, 8)
+        sub各項目定義変換処理(strData, KeyCtrl.伝票日付)
         strData = Split(mXml画面定義.Xml伝票番号, ",")
-        sub各項目定義変換処理(strData, 9)
+        sub各項目定義変換処理(strData, KeyCtrl.伝票番号)
 
     End Sub
     ''' <summary>

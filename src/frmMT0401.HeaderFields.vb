@@ -14,14 +14,14 @@ Partial Public Class frmMT0401
     Private Sub sub画面項目セット処理()
 
         '画面項目　属性設定
-        subSet画面項目属性(2, Nothing, chkPrint)
-        subSet画面項目属性(3, lblOutTenpoCD, txtOutTenpo, lblOutTenpoNM)
-        subSet画面項目属性(4, lblInTenpoCD, txtInTenpo, lblInTenpoNM)
-        subSet画面項目属性(5, lblTantoCD, txtTanto, lblTantoNM)
-        subSet画面項目属性(6, lblBiko, txtBiko)
-        subSet画面項目属性(7, lblSDate, txtSDate)
-        subSet画面項目属性(8, lblDDate, txtDDate)
-        subSet画面項目属性(9, lblDenp, txtDenp)
+        subSet画面項目属性(KeyCtrl.伝票印刷, Nothing, chkPrint)
+        subSet画面項目属性(KeyCtrl.出荷店舗, lblOutTenpoCD, txtOutTenpo, lblOutTenpoNM)
+        subSet画面項目属性(KeyCtrl.入荷店舗, lblInTenpoCD, txtInTenpo, lblInTenpoNM)
+        subSet画面項目属性(KeyCtrl.担当者, lblTantoCD, txtTanto, lblTantoNM)
+        subSet画面項目属性(KeyCtrl.備考, lblBiko, txtBiko)
+        subSet画面項目属性(KeyCtrl.処理日付, lblSDate, txtSDate)
+        subSet画面項目属性(KeyCtrl.伝票日付, lblDDate, txtDDate)
+        subSet画面項目属性(KeyCtrl.伝票番号, lblDenp, txtDenp)
 
     End Sub
 
@@ -203,7 +203,7 @@ Partial Public Class frmMT0401
         Dim lngI As Integer
 
         '初期値の設定
-        For lngI = 2 To 9
+        For lngI = KeyCtrl.伝票印刷 To KeyCtrl.伝票番号
 
             If gudt項目Data(lngI).intInit > 0 Or bln初期化 Then
 
@@ -212,10 +212,10 @@ Partial Public Class frmMT0401
                 mblnChk_Cancel = True
                 Select Case lngI
 
-                    Case 2      '印刷
+                    Case KeyCtrl.伝票印刷      '印刷
                         chkPrint.Checked = CBool(gudt項目Data(lngI).strNewSet)
 
-                    Case 3
+                    Case KeyCtrl.出荷店舗
                         If gint出庫入庫Mode = 0 Then
                             ' When gintIni処理店舗 is 99999, gintIni店舗 is used instead. The other
                             ' store side gets the configured strNewSet and a blank name.
@@ -231,7 +231,7 @@ Partial Public Class frmMT0401
                             lblOutTenpoNM.Text = ""
                         End If
 
-                    Case 4
+                    Case KeyCtrl.入荷店舗
                         If gint出庫入庫Mode = 1 Then
                             If gintIni処理店舗 <> 99999 Then
                                 mctrlKey(lngI).Text = gintIni処理店舗.ToString
@@ -245,11 +245,11 @@ Partial Public Class frmMT0401
                             lblInTenpoNM.Text = ""
                         End If
 
-                    Case 5
+                    Case KeyCtrl.担当者
                         mctrlKey(lngI).Text = glngIni担当者.ToString
                         lblTantoNM.Text = fncGetNM_MyTable(gdtbTANTO, glngIni担当者)
 
-                    Case 7, 8
+                    Case KeyCtrl.処理日付, KeyCtrl.伝票日付
                         '0:表示なし 1:シェル日付 2:年月日で表示
                         Select Case fncCheck_CInt(gudt項目Data(lngI).strNewSet)
                             ' A setting of 0 leaves the date blank; 1 and 2 both give today's date
@@ -260,7 +260,7 @@ Partial Public Class frmMT0401
                                 mctrlKey(lngI).Text = Format(Today, "yyyy/MM/dd")
                         End Select
 
-                    Case 9      '伝票番号
+                    Case KeyCtrl.伝票番号      '伝票番号
                         '初期化
                         If gbln伝票番号入力 Or bln初期化 Then
                             mctrlKey(lngI).Text = gudt項目Data(lngI).strNewSet
@@ -282,12 +282,12 @@ Partial Public Class frmMT0401
 
         '初期値の設定
         mblnChk_Cancel = True
-        For lngI = 3 To 9
+        For lngI = KeyCtrl.出荷店舗 To KeyCtrl.伝票番号
 
             If gudt項目Data(lngI).intFocus > 0 Then
                 ' In new mode, when the slip number is the configured start field, focus goes to
                 ' the incoming store instead.
-                If genmMode = 処理Mode.新規 And lngI = 9 Then
+                If genmMode = 処理Mode.新規 And lngI = KeyCtrl.伝票番号 Then
                     txtInTenpo.Focus()
                 Else
                     mctrlKey(lngI).Focus()
@@ -299,7 +299,7 @@ Partial Public Class frmMT0401
         Next
 
         ' Used when no field from 3 to 9 has intFocus set.
-        mctrlKey(4).Focus()
+        mctrlKey(KeyCtrl.入荷店舗).Focus()
         mblnChk_Cancel = False
 
     End Sub
@@ -312,25 +312,25 @@ Partial Public Class frmMT0401
         Dim lngI As Integer
 
         strMsg = ""
-        For lngI = 3 To 9
+        For lngI = KeyCtrl.出荷店舗 To KeyCtrl.伝票番号
 
             ' Index 6 is the remark, which may be left empty.
-            If lngI <> 6 Then   '備考
+            If lngI <> KeyCtrl.備考 Then   '備考
 
                 Select Case mctrlKey(lngI).Text
                     Case ""
                         Select Case lngI
-                            Case 3      '出荷店舗
+                            Case KeyCtrl.出荷店舗      '出荷店舗
                                 strMsg = "出荷" & mXml画面定義.XmlTENPO & "番号の入力がありません"
-                            Case 4      '入荷店舗
+                            Case KeyCtrl.入荷店舗      '入荷店舗
                                 strMsg = "入荷" & mXml画面定義.XmlTENPO & "番号の入力がありません"
-                            Case 5
+                            Case KeyCtrl.担当者
                                 strMsg = mXml画面定義.XmlTANTO & "の入力がありません"
-                            Case 7
+                            Case KeyCtrl.処理日付
                                 strMsg = "処理日の入力がありません"
-                            Case 8
+                            Case KeyCtrl.伝票日付
                                 strMsg = "伝票日付の入力がありません"
-                            Case 9
+                            Case KeyCtrl.伝票番号
                                 strMsg = "伝票番号の入力がありません"
                         End Select
 
@@ -355,13 +355,13 @@ Partial Public Class frmMT0401
         '出荷店舗番号の存在チェック
         If fncGetNM_MyTable(gdtbTENPO, CInt(txtOutTenpo.Text)) = "未登録" Then
             strMsg = "出荷" & mXml画面定義.XmlTENPO & "番号の登録がありません"
-            lngI = 3
+            lngI = KeyCtrl.出荷店舗
         End If
         '入荷店舗番号の存在チェック
         If strMsg = "" Then
             If fncGetNM_MyTable(gdtbTENPO, CInt(txtInTenpo.Text)) = "未登録" Then
                 strMsg = "入荷" & mXml画面定義.XmlTENPO & "番号の登録がありません"
-                lngI = 4
+                lngI = KeyCtrl.入荷店舗
             End If
         End If
 
@@ -369,7 +369,7 @@ Partial Public Class frmMT0401
         If strMsg = "" Then
             If fncGetNM_MyTable(gdtbTANTO, CInt(txtTanto.Text)) = "未登録" Then
                 strMsg = mXml画面定義.XmlTANTO & "番号の登録がありません"
-                lngI = 5
+                lngI = KeyCtrl.担当者
             End If
         End If
 
@@ -381,9 +381,9 @@ Partial Public Class frmMT0401
                 ' store in sub新規表入力, so the outgoing one gets focus; any other mode locks the
                 ' outgoing one.
                 If gint出庫入庫Mode = 1 Then
-                    lngI = 3
+                    lngI = KeyCtrl.出荷店舗
                 Else
-                    lngI = 4
+                    lngI = KeyCtrl.入荷店舗
                 End If
             End If
         End If
@@ -397,7 +397,7 @@ Partial Public Class frmMT0401
         End If
 
         ' A slip number of zero is refused silently, with no message and no change of focus.
-        If CInt(mctrlKey(9).Text.Trim) = 0 Then
+        If CInt(mctrlKey(KeyCtrl.伝票番号).Text.Trim) = 0 Then
             Return False
         End If
 
@@ -410,26 +410,26 @@ Partial Public Class frmMT0401
         Dim lngI As Integer
 
         strMsg = ""
-        For lngI = 3 To 9
+        For lngI = KeyCtrl.出荷店舗 To KeyCtrl.伝票番号
 
-            If lngI <> 6 Then  '備考
+            If lngI <> KeyCtrl.備考 Then  '備考
 
                 ' For a search, empty and zero count alike as missing. Staff and slip date may be
                 ' left out: Continue For skips the Exit For.
                 If fncCheck_CLng(mctrlKey(lngI).Text) = 0 Then
 
                     Select Case lngI
-                        Case 3      '出荷店舗
+                        Case KeyCtrl.出荷店舗      '出荷店舗
                             strMsg = "出荷" & mXml画面定義.XmlTENPO & "番号の入力がありません"
-                        Case 4      '入荷店舗
+                        Case KeyCtrl.入荷店舗      '入荷店舗
                             strMsg = "入荷" & mXml画面定義.XmlTENPO & "番号の入力がありません"
-                        Case 5      '担当者
+                        Case KeyCtrl.担当者      '担当者
                             Continue For
-                        Case 7      '処理日付
+                        Case KeyCtrl.処理日付      '処理日付
                             strMsg = "処理日の入力がありません"
-                        Case 8      '伝票日付
+                        Case KeyCtrl.伝票日付      '伝票日付
                             Continue For
-                        Case 9      '伝票番号
+                        Case KeyCtrl.伝票番号      '伝票番号
                             strMsg = "伝票番号の入力がありません"
                     End Select
                     Exit For

@@ -230,7 +230,7 @@ Partial Public Class frmMT0401
 
             ' The sending store starts from the new-entry value of item 3, the shipping-store item
             ' saved by subSaveMyXML.
-            Me.txtOutTenpo.Text = gudt項目Data(3).strNewSet
+            Me.txtOutTenpo.Text = gudt項目Data(KeyCtrl.出荷店舗).strNewSet
             Me.lblOutTenpoNM.Text = ""
             Me.txtOutTenpo.Focus()
         Else
@@ -440,14 +440,14 @@ Partial Public Class frmMT0401
         xmlSerialzr = New XmlSerializer(GetType(XmlData))
 
         ' Settings items 2 to 9 each map to one field of the screen definition.
-        mXml画面定義.Xml伝票印刷 = fncMake1Line(gudt項目Data(2))
-        mXml画面定義.Xml出荷店舗 = fncMake1Line(gudt項目Data(3))
-        mXml画面定義.Xml入荷店舗 = fncMake1Line(gudt項目Data(4))
-        mXml画面定義.Xml担当者 = fncMake1Line(gudt項目Data(5))
-        mXml画面定義.Xml備考 = fncMake1Line(gudt項目Data(6))
-        mXml画面定義.Xml処理日付 = fncMake1Line(gudt項目Data(7))
-        mXml画面定義.Xml伝票日付 = fncMake1Line(gudt項目Data(8))
-        mXml画面定義.Xml伝票番号 = fncMake1Line(gudt項目Data(9))
+        mXml画面定義.Xml伝票印刷 = fncMake1Line(gudt項目Data(KeyCtrl.伝票印刷))
+        mXml画面定義.Xml出荷店舗 = fncMake1Line(gudt項目Data(KeyCtrl.出荷店舗))
+        mXml画面定義.Xml入荷店舗 = fncMake1Line(gudt項目Data(KeyCtrl.入荷店舗))
+        mXml画面定義.Xml担当者 = fncMake1Line(gudt項目Data(KeyCtrl.担当者))
+        mXml画面定義.Xml備考 = fncMake1Line(gudt項目Data(KeyCtrl.備考))
+        mXml画面定義.Xml処理日付 = fncMake1Line(gudt項目Data(KeyCtrl.処理日付))
+        mXml画面定義.Xml伝票日付 = fncMake1Line(gudt項目Data(KeyCtrl.伝票日付))
+        mXml画面定義.Xml伝票番号 = fncMake1Line(gudt項目Data(KeyCtrl.伝票番号))
         xmlSerialzr.Serialize(xmlStreamW, mXml画面定義)
 
         xmlStreamW.Close()

@@ -10,10 +10,10 @@ Public Class frmMT0401_設定
     ''' Arrays are used only at indexes 2 to 9, which line up with gudt項目Data; each holds the
     ''' control numbered one higher. Indexes 0 and 1 stay Nothing.
     ''' </summary>
-    Private mrbn(9) As System.Windows.Forms.RadioButton
-    Private mcboUse(9) As System.Windows.Forms.ComboBox
-    Private mcboInit(9) As System.Windows.Forms.ComboBox
-    Private mtxtValue(9) As System.Windows.Forms.TextBox
+    Private mrbn(C_MAX_項目) As System.Windows.Forms.RadioButton
+    Private mcboUse(C_MAX_項目) As System.Windows.Forms.ComboBox
+    Private mcboInit(C_MAX_項目) As System.Windows.Forms.ComboBox
+    Private mtxtValue(C_MAX_項目) As System.Windows.Forms.TextBox
     Const F終了 = 1
     Const F中止 = 3
     Const F実行 = 12
@@ -160,22 +160,22 @@ Public Class frmMT0401_設定
 
     Private Sub subLoad設定()
         Dim intI As Integer
-        For intI = 2 To 9
+        For intI = KeyCtrl.伝票印刷 To KeyCtrl.伝票番号
             Call subSetComboBox(mcboUse(intI), gudt項目Data(intI).intLevel)
             Call subSetComboBox(mcboInit(intI), gudt項目Data(intI).intInit)
             Dim intValue As Integer = fncCheck_CInt(gudt項目Data(intI).strNewSet.Trim)
             ' Field 2 is forced to 0 or 1. Fields 3 and 5 show the ini values rather than
             ' strNewSet, and saving then copies those values into strNewSet.
             Select Case intI
-                Case 2
+                Case KeyCtrl.伝票印刷
                     If intValue = 0 Then
                         mtxtValue(intI).Text = "0"
                     Else
                         mtxtValue(intI).Text = "1"
                     End If
-                Case 3
+                Case KeyCtrl.出荷店舗
                     mtxtValue(intI).Text = gintIni処理店舗.ToString
-                Case 5
+                Case KeyCtrl.担当者
                     mtxtValue(intI).Text = glngIni担当者.ToString
                 Case Else
                     mtxtValue(intI).Text = gudt項目Data(intI).strNewSet
@@ -212,7 +212,7 @@ Public Class frmMT0401_設定
             Exit Function
         End If
 
-        For intI = 2 To 9
+        For intI = KeyCtrl.伝票印刷 To KeyCtrl.伝票番号
             With gudt項目Data(intI)
                 ' Xor 1 turns index 0 into 1 and index 1 into 0. A stored level of 2 therefore
                 ' comes back as 1.
