@@ -297,8 +297,8 @@ Partial Public Class frmMT0401
 
         'データ入力行数を超えた場合に増やす
         If mrsMEISAI.MaxMRows >= gudtMeisai.Length Then
-            ReDim Preserve gudtMeisai(mrsMEISAI.MaxMRows + 5)
-            ReDim Preserve gudtIniValue(mrsMEISAI.MaxMRows + 5)
+            ReDim Preserve gudtMeisai(mrsMEISAI.MaxMRows + C_SIZE_INIT)
+            ReDim Preserve gudtIniValue(mrsMEISAI.MaxMRows + C_SIZE_INIT)
         End If
 
 

@@ -113,7 +113,7 @@ Partial Public Class frmMT0401
         End If
 
         '入力店舗
-        If gint出庫入庫Mode = 1 Then
+        If gint出庫入庫Mode = 入出庫Mode.入庫処理Mode Then
             txtInTenpo.Enabled = False
             cboInTenpo.Enabled = False
         Else
@@ -148,7 +148,7 @@ Partial Public Class frmMT0401
         lblOutTenpoNM.Refresh()
 
         '店舗名チェック
-        If lblOutTenpoNM.Text <> "未登録" And txtInTenpo.Enabled = False Then
+        If lblOutTenpoNM.Text <> C_NM_NG And txtInTenpo.Enabled = False Then
 
             If txtOutTenpo.Text = txtInTenpo.Text Then
                 Dim strMsg As String = "出荷" & mXml画面定義.XmlTENPO & "と入荷" & mXml画面定義.XmlTENPO & "が同じです。"
@@ -168,7 +168,7 @@ Partial Public Class frmMT0401
         lblInTenpoNM.Refresh()
 
         '店舗名チェック
-        If lblInTenpoNM.Text <> "未登録" Then
+        If lblInTenpoNM.Text <> C_NM_NG Then
 
             If txtOutTenpo.Text = txtInTenpo.Text Then
                 ' No warning while the mouse is over the outgoing store box or combo, nor while
@@ -216,10 +216,10 @@ Partial Public Class frmMT0401
                         chkPrint.Checked = CBool(gudt項目Data(lngI).strNewSet)
 
                     Case KeyCtrl.出荷店舗
-                        If gint出庫入庫Mode = 0 Then
+                        If gint出庫入庫Mode = 入出庫Mode.出庫処理Mode Then
                             ' When gintIni処理店舗 is 99999, gintIni店舗 is used instead. The other
                             ' store side gets the configured strNewSet and a blank name.
-                            If gintIni処理店舗 <> 99999 Then
+                            If gintIni処理店舗 <> C_本部店舗 Then
                                 mctrlKey(lngI).Text = gintIni処理店舗.ToString
                                 lblOutTenpoNM.Text = fncGetNM_MyTable(gdtbTENPO, gintIni処理店舗)
                             Else
@@ -232,8 +232,8 @@ Partial Public Class frmMT0401
                         End If
 
                     Case KeyCtrl.入荷店舗
-                        If gint出庫入庫Mode = 1 Then
-                            If gintIni処理店舗 <> 99999 Then
+                        If gint出庫入庫Mode = 入出庫Mode.入庫処理Mode Then
+                            If gintIni処理店舗 <> C_本部店舗 Then
                                 mctrlKey(lngI).Text = gintIni処理店舗.ToString
                                 lblInTenpoNM.Text = fncGetNM_MyTable(gdtbTENPO, gintIni処理店舗)
                             Else
@@ -353,13 +353,13 @@ Partial Public Class frmMT0401
         End If
 
         '出荷店舗番号の存在チェック
-        If fncGetNM_MyTable(gdtbTENPO, CInt(txtOutTenpo.Text)) = "未登録" Then
+        If fncGetNM_MyTable(gdtbTENPO, CInt(txtOutTenpo.Text)) = C_NM_NG Then
             strMsg = "出荷" & mXml画面定義.XmlTENPO & "番号の登録がありません"
             lngI = KeyCtrl.出荷店舗
         End If
         '入荷店舗番号の存在チェック
         If strMsg = "" Then
-            If fncGetNM_MyTable(gdtbTENPO, CInt(txtInTenpo.Text)) = "未登録" Then
+            If fncGetNM_MyTable(gdtbTENPO, CInt(txtInTenpo.Text)) = C_NM_NG Then
                 strMsg = "入荷" & mXml画面定義.XmlTENPO & "番号の登録がありません"
                 lngI = KeyCtrl.入荷店舗
             End If
@@ -367,7 +367,7 @@ Partial Public Class frmMT0401
 
         '担当者番号の存在チェック
         If strMsg = "" Then
-            If fncGetNM_MyTable(gdtbTANTO, CInt(txtTanto.Text)) = "未登録" Then
+            If fncGetNM_MyTable(gdtbTANTO, CInt(txtTanto.Text)) = C_NM_NG Then
                 strMsg = mXml画面定義.XmlTANTO & "番号の登録がありません"
                 lngI = KeyCtrl.担当者
             End If
@@ -380,7 +380,7 @@ Partial Public Class frmMT0401
                 ' Focus goes to the store field the user can still edit: mode 1 locks the incoming
                 ' store in sub新規表入力, so the outgoing one gets focus; any other mode locks the
                 ' outgoing one.
-                If gint出庫入庫Mode = 1 Then
+                If gint出庫入庫Mode = 入出庫Mode.入庫処理Mode Then
                     lngI = KeyCtrl.出荷店舗
                 Else
                     lngI = KeyCtrl.入荷店舗

@@ -218,7 +218,7 @@ Partial Public Class frmMT0401
         If gint出庫入庫Mode = 入出庫Mode.入庫処理Mode Then
             ' Any value other than 99999 fixes the store being processed, so the receiving store
             ' is filled and locked.
-            If gintIni処理店舗 <> 99999 Then
+            If gintIni処理店舗 <> C_本部店舗 Then
                 Me.txtInTenpo.Text = gintIni処理店舗.ToString
                 Me.txtInTenpo.Enabled = False
                 Me.cboInTenpo.Enabled = False
@@ -236,7 +236,7 @@ Partial Public Class frmMT0401
         Else
             ' Only the shipping mode locks the sending store. Move mode always leaves it editable,
             ' as sub画面初期化 also does.
-            If (gintIni処理店舗 <> 99999) And _
+            If (gintIni処理店舗 <> C_本部店舗) And _
                gint出庫入庫Mode = 入出庫Mode.出庫処理Mode Then
                 Me.txtOutTenpo.Text = gintIni処理店舗.ToString
                 Me.txtOutTenpo.Enabled = False
@@ -292,7 +292,7 @@ Partial Public Class frmMT0401
 
                 If gint出庫入庫Mode = 入出庫Mode.入庫処理Mode Then
 
-                    If gintIni処理店舗 = 99999 Then
+                    If gintIni処理店舗 = C_本部店舗 Then
                         If Not .txtInTenpo.Enabled Then .txtInTenpo.Enabled = True
                         If Not .cboInTenpo.Enabled Then .cboInTenpo.Enabled = True
                     End If
@@ -302,7 +302,7 @@ Partial Public Class frmMT0401
                 Else
                     ' Move mode keeps the sending store editable even with a fixed processing
                     ' store.
-                    If gintIni処理店舗 = 99999 Or gint出庫入庫Mode = 入出庫Mode.移動処理Mode Then
+                    If gintIni処理店舗 = C_本部店舗 Or gint出庫入庫Mode = 入出庫Mode.移動処理Mode Then
                         If Not .txtOutTenpo.Enabled Then .txtOutTenpo.Enabled = True
                         If Not .cboOutTenpo.Enabled Then .cboOutTenpo.Enabled = True
                     End If
@@ -346,8 +346,8 @@ Partial Public Class frmMT0401
                 Me.mrsMEISAI.MaxMRows = 0
             End If
             ' ReDim drops earlier contents and leaves six empty elements, 0 to 5.
-            ReDim gudtMeisai(5)
-            ReDim gudtIniValue(5)
+            ReDim gudtMeisai(C_SIZE_INIT)
+            ReDim gudtIniValue(C_SIZE_INIT)
 
         End If
         mblnChk_Cancel = False

@@ -534,8 +534,8 @@ Partial Public Class frmMT0401
         gintReadMax = gobjIDOTZ.mintM_Raed_Max
 
         'グローバル配列に退避
-        ReDim gudtMeisai(gintReadMax + 5)
-        ReDim gudtIniValue(gintReadMax + 5)
+        ReDim gudtMeisai(gintReadMax + C_SIZE_INIT)
+        ReDim gudtIniValue(gintReadMax + C_SIZE_INIT)
         ' Copying from index 0 keeps the one-based row numbers of mudtM. mudtM may hold at most
         ' gintReadMax + 6 elements, or CopyTo throws. Slots after the copied data stay at their
         ' defaults.
@@ -556,9 +556,9 @@ Partial Public Class frmMT0401
             ' An eight-digit yyyymmdd value gets slashes after the fourth and sixth digits.
             .txtDDate.Text = Format(gobjIDOTZ.mudtKey.intDDATE, "####/##/##")
 
-            If .lblOutTenpoNM.Text = "未登録" Then .lblOutTenpoNM.BackColor = Color.Red
-            If .lblInTenpoNM.Text = "未登録" Then .lblInTenpoNM.BackColor = Color.Red
-            If .lblTantoNM.Text = "未登録" Then .lblTantoNM.BackColor = Color.Red
+            If .lblOutTenpoNM.Text = C_NM_NG Then .lblOutTenpoNM.BackColor = Color.Red
+            If .lblInTenpoNM.Text = C_NM_NG Then .lblInTenpoNM.BackColor = Color.Red
+            If .lblTantoNM.Text = C_NM_NG Then .lblTantoNM.BackColor = Color.Red
 
         End With
 
@@ -584,8 +584,8 @@ Partial Public Class frmMT0401
 
         If genmMode = 処理Mode.変更 Then
             mrsMEISAI.Focus()   '20040709
-            mrsMEISAI.KeyAction(CType(18, GrapeCity.Win.ElTabelle.MKeyAction))
-            mrsMEISAI.KeyAction(CType(16, GrapeCity.Win.ElTabelle.MKeyAction))
+            mrsMEISAI.KeyAction(GrapeCity.Win.ElTabelle.MKeyAction.FirstCell)
+            mrsMEISAI.KeyAction(GrapeCity.Win.ElTabelle.MKeyAction.EnterCell)
         ElseIf genmMode = 処理Mode.削除 Then 'FKey12-Mode表示部へ遷移
             CntFP.mcntFPstrMsg = " F12実行で、この伝票を削除します。"
             CntFP.cntsubFP_Disp(5)

@@ -384,7 +384,7 @@ Module modMT0401
             .mudtSNAME(0).mintKAISYA = gintIni会社
             .mudtSNAME(0).mintMAIN = 999
             .mudtSNAME(0).mlngSUB = 159
-            gint出庫入庫Mode = 0
+            gint出庫入庫Mode = 入出庫Mode.出庫処理Mode
             If .fncその他名_get() = True Then gint出庫入庫Mode = .mudtSNAME(0).mdecVALUE1
 
             '在庫連動

@@ -7,11 +7,11 @@ Namespace GrapeCity.Win.ElTabelle
         NextColumn = 1
         ''' <summary>Inserts a record at the active record, only when AllowUserToAddMRows.</summary>
         InsertRow = 5
-        ''' <summary>Begins editing the active cell (16, also passed by number).</summary>
+        ''' <summary>Begins editing the active cell.</summary>
         EnterCell = 16
         ''' <summary>Leaves the edit, putting back the value the cell had when the edit began.</summary>
         LeftCellEdit = 17
-        ''' <summary>Goes to the first record's first enterable cell (18, passed by number).</summary>
+        ''' <summary>Goes to the first record's first enterable cell.</summary>
         FirstCell = 18
     End Enum
 
