@@ -22,7 +22,6 @@ Partial Public Class frmMT0401
         Dim frmS As mFrmSYOHN_SELECT
         Dim intCol As Integer
         Dim lngCode As Integer
-        Dim strMsg_Code As String
 
 
         intRow = mrsMEISAI.ActiveMRowIndex
@@ -56,8 +55,7 @@ Partial Public Class frmMT0401
                 ' only Yes takes its JAN.
                 If mrsMEISAI.ActiveCellKey = "JAN" AndAlso fncCheck_CLng(mrsMEISAI.ActiveCell.Text) > 0 Then
                     objEOS = New frmEosCode
-                    intStatus = 0
-                    intStatus = objEOS.GetJanFromEosCode(CLng(mrsMEISAI.ActiveCell.Text), fncCheck_CInt(CType(Me.txtOutTenpo, TextBox).Text), 0)
+                    intStatus = objEOS.GetJanFromEosCode(CLng(mrsMEISAI.ActiveCell.Text), fncCheck_CInt(Me.txtOutTenpo.Text), 0)
                     If intStatus = 1 Then
                         ' The EOS text is written before the cell text is replaced, so it records
                         ' the code that was typed rather than the JAN it resolved to.
@@ -92,13 +90,13 @@ Partial Public Class frmMT0401
                     With frmS
                         .CommDB = gobjCommDB
                         .mintInKaisya = gintIni会社
-                        .mintInTENPO = fncCheck_CInt(CType(Me.txtOutTenpo, TextBox).Text)
+                        .mintInTENPO = fncCheck_CInt(Me.txtOutTenpo.Text)
                         .mblnMultiSelect = False
                         .mbln初期表示 = False
                         .mblnTaxMode = True
                         .mintSyohnTenpoLock = gintSyohnTenpoLock
                     End With
-                    CType(frmS, Form).ShowDialog()
+                    frmS.ShowDialog()
                     Me.Refresh()
 
                     ' Only the first selected product is used, because multi-select is off.
@@ -119,7 +117,7 @@ Partial Public Class frmMT0401
                     ' Only a result above -1 is written to the cell.
                     If -1 < lngCode Then
                         mrsMEISAI.ActiveCell.Text = lngCode.ToString
-                        CType(mrsMEISAI, Control).Focus()
+                        mrsMEISAI.Focus()
                         mrsMEISAI.ActiveCellKey = "KOSU"
                     End If
                 End If
@@ -155,7 +153,6 @@ Partial Public Class frmMT0401
         Dim frmS As mFrmSYOHN_SELECT
         Dim intRtn As Integer
         Dim intCol As Integer
-        Dim strMsg_Code As String
         Dim intMrsJAN As Integer
         Dim intMrsBMN As Integer
 
@@ -172,13 +169,13 @@ Partial Public Class frmMT0401
             With frmS
                 .CommDB = gobjCommDB
                 .mintInKaisya = gintIni会社
-                .mintInTENPO = fncCheck_CInt(CType(Me.txtOutTenpo, TextBox).Text)
+                .mintInTENPO = fncCheck_CInt(Me.txtOutTenpo.Text)
                 .mblnMultiSelect = False
                 .mbln初期表示 = False
                 .mblnTaxMode = True
                 .mintSyohnTenpoLock = gintSyohnTenpoLock
             End With
-            CType(frmS, Form).ShowDialog()
+            frmS.ShowDialog()
             Me.Refresh()
 
             If frmS.mblnOutFlag = True Then
@@ -205,7 +202,7 @@ Partial Public Class frmMT0401
             ' Only a result above -1 is written to the cell.
             If -1 < intRtn Then
                 mrsMEISAI.ActiveCell.Text = intRtn.ToString
-                CType(mrsMEISAI, Control).Focus()
+                mrsMEISAI.Focus()
                 mrsMEISAI.ActiveCellKey = "KOSU"
             End If
         End If
@@ -260,7 +257,7 @@ Partial Public Class frmMT0401
             ' Focus is put back only when the failing row is not the last row of the sheet.
             If intRow + 1 < mrsMEISAI.MaxMRows Then
                 'エラーの場合はフォーカスを設定する
-                CType(mrsMEISAI, Control).Focus()
+                mrsMEISAI.Focus()
             End If
         End If
 
@@ -452,7 +449,7 @@ Partial Public Class frmMT0401
         Dim lngJan As Long
 
         strMsg = ""
-        intTenpo = fncCheck_CInt(CType(Me.txtOutTenpo, TextBox).Text)
+        intTenpo = fncCheck_CInt(Me.txtOutTenpo.Text)
         lngJan = CLng(mrsMEISAI.ActiveCell.Text)
 
         'ＪＡＮコードから商品マスタを取得する
@@ -704,7 +701,7 @@ Partial Public Class frmMT0401
         gudtMeisai(intRow).intLine = intMRow + 1
         gudtMeisai(intRow).intMKUBN = udtSYOHN.mintSETKUB       '商品マスタの単品管理区分
         gudtMeisai(intRow).intBGYO = 0                          '新規行
-        gudtMeisai(intRow).lngTANTO = fncCheck_CLng(CType(Me.txtTanto, TextBox).Text)   '担当者
+        gudtMeisai(intRow).lngTANTO = fncCheck_CLng(Me.txtTanto.Text)   '担当者
         gudtMeisai(intRow).intSIIRE = udtSYOHN.mintSIIRE        '仕入先
         gudtMeisai(intRow).intMAKER = udtSYOHN.mintMAKER        'メーカー
         gudtMeisai(intRow).intBUMON = udtSYOHN.mintBUMON        '部門

@@ -139,10 +139,8 @@ Partial Public Class frmMT0401
     Private Function fncMake1Line(ByVal udt項目Data As modMT0401.項目) As [String]
         ' The fields are joined in the same order that sub各項目定義変換処理 reads them back. For example,
         ' intLevel 3 becomes "0003" and intFocus 12 becomes "00012".
-        Dim strReturn As String
         Dim strWork As String
 
-        strWork = ""
         With udt項目Data
             strWork = .strName
             strWork &= "," & Format(.intLevel, "0000")
@@ -156,9 +154,8 @@ Partial Public Class frmMT0401
             strWork &= "," & .strMemo1
             strWork &= "," & .strMemo2
         End With
-        strReturn = strWork
 
-        Return strReturn
+        Return strWork
     End Function
     Private Function fncPrint(ByVal strSQL As String) As Boolean
         Dim mintRet As Integer = -1
@@ -574,12 +571,10 @@ Partial Public Class frmMT0401
                 lblDKEI.Visible = False
                 lblTDkei.Visible = False
             End If
-            Dim x As Integer
             ' These are pixel offsets from the sheet's left edge. With a row header of 40 and
             ' column widths of 100, 150, 60 and 80, JAN spans 40 to 140. BUMON starts at 430 and
             ' ends at 510. Column 3's width is used both for the offset and for BUMON's own width.
-            x = .RowHeaders.GetColumnWidth(0)
-            Me.mintPosX1_mrsJAN = x
+            Me.mintPosX1_mrsJAN = .RowHeaders.GetColumnWidth(0)
             Me.mintPosX2_mrsJAN = Me.mintPosX1_mrsJAN + .ColumnHeaders(0, 0).Size.Width
             Me.mintPosX1_mrsBUMON = Me.mintPosX2_mrsJAN + .ColumnHeaders(1, 0).Size.Width
             Me.mintPosX1_mrsBUMON = Me.mintPosX1_mrsBUMON + .ColumnHeaders(2, 0).Size.Width

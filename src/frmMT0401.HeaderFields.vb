@@ -66,8 +66,6 @@ Partial Public Class frmMT0401
 
     Private Sub txtDenp_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtDenp.KeyDown
 
-        Dim strMsg As String = ""
-
         If e.KeyCode <> Keys.Enter Then Exit Sub
 
         '伝票情報の取得

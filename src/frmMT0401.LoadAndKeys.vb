@@ -317,9 +317,9 @@ Partial Public Class frmMT0401
                     If Not .txtDenp.Enabled Then .txtDenp.Enabled = True
                 End If
 
-                .lblOutTenpoNM.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
-                .lblInTenpoNM.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
-                .lblTantoNM.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
+                .lblOutTenpoNM.BackColor = Color.FromArgb(192, 255, 255)
+                .lblInTenpoNM.BackColor = Color.FromArgb(192, 255, 255)
+                .lblTantoNM.BackColor = Color.FromArgb(192, 255, 255)
             End With
 
             mblnFkeyUse(F終了) = True
@@ -773,9 +773,7 @@ Partial Public Class frmMT0401
                          MessageBoxButtons.YesNo, _
                          MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
                 If dlgres = Windows.Forms.DialogResult.Yes Then
-                    Dim k As Integer
-                    k = 1
-                    If fncUpdatePrintFlg(k) Then
+                    If fncUpdatePrintFlg(1) Then
                         CntFP.mcntFPstrMsg = " 伝票印刷対象データを対象外に変更しました"
                     Else
                         CntFP.mcntFPstrMsg = " 印刷済フラグの更新処理に失敗しました"

@@ -183,7 +183,6 @@ Partial Public Class frmMT0401
         Dim intMR As Integer = 0
 
         Dim lstUnitDataList As New List(Of clsIDOT.ClsIDOT.Data_M)  'レコードの追加行数
-        Dim intSEQ As Integer = 0                           '拡張行数
         Dim intDENPR As Integer = 0                         '伝票印刷フラグ
 
         If Me.chkPrint.Checked = True Then intDENPR = 1
@@ -281,7 +280,6 @@ Partial Public Class frmMT0401
         Dim blnRtn As Boolean
         Dim intRow As Integer = 0
         Dim new_udtM As clsIDOT.ClsIDOT.Data_M = Nothing
-        Dim intMR As Integer = 0
         Dim intOut_Tor_Flg As Integer
         Dim intIn_Tor_Flg As Integer
         Dim intRtn As Integer
@@ -528,8 +526,6 @@ Partial Public Class frmMT0401
 #End Region
 
     Private Sub sub表示_1伝票()
-
-        Dim strMode As String = ""
 
         gintReadMax = gobjIDOTZ.mintM_Raed_Max
 

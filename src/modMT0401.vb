@@ -421,61 +421,61 @@ Module modMT0401
 
                 .mudtSNAME(0).mlngSUB = 101
                 If .fncその他名_get Then
-                    gintDispSort_03 = CDec(.mudtSNAME(0).mdecVALUE1)
+                    gintDispSort_03 = .mudtSNAME(0).mdecVALUE1
                 End If
                 .mudtSNAME(0).mlngSUB = 102
                 If .fncその他名_get Then
-                    gintDispSort_07 = CDec(.mudtSNAME(0).mdecVALUE1)
+                    gintDispSort_07 = .mudtSNAME(0).mdecVALUE1
                 End If
                 .mudtSNAME(0).mlngSUB = 103
                 If .fncその他名_get Then
-                    gintDispSort_06 = CDec(.mudtSNAME(0).mdecVALUE1)
+                    gintDispSort_06 = .mudtSNAME(0).mdecVALUE1
                 End If
                 .mudtSNAME(0).mlngSUB = 104
                 If .fncその他名_get Then
-                    gintDispSort_05 = CDec(.mudtSNAME(0).mdecVALUE1)
+                    gintDispSort_05 = .mudtSNAME(0).mdecVALUE1
                 End If
                 .mudtSNAME(0).mlngSUB = 105
                 If .fncその他名_get Then
-                    gintDispSort_08 = CDec(.mudtSNAME(0).mdecVALUE1)
+                    gintDispSort_08 = .mudtSNAME(0).mdecVALUE1
                 End If
                 .mudtSNAME(0).mlngSUB = 106
                 If .fncその他名_get Then
-                    gintDispSort_09 = CDec(.mudtSNAME(0).mdecVALUE1)
+                    gintDispSort_09 = .mudtSNAME(0).mdecVALUE1
                 End If
                 .mudtSNAME(0).mlngSUB = 107
                 If .fncその他名_get Then
-                    gintDispSort_14 = CDec(.mudtSNAME(0).mdecVALUE1)
+                    gintDispSort_14 = .mudtSNAME(0).mdecVALUE1
                 End If
                 .mudtSNAME(0).mlngSUB = 108
                 If .fncその他名_get Then
-                    gintDispSort_22 = CDec(.mudtSNAME(0).mdecVALUE1)
+                    gintDispSort_22 = .mudtSNAME(0).mdecVALUE1
                 End If
                 .mudtSNAME(0).mlngSUB = 109
                 If .fncその他名_get Then
-                    gintDispSort_23 = CDec(.mudtSNAME(0).mdecVALUE1)
+                    gintDispSort_23 = .mudtSNAME(0).mdecVALUE1
                 End If
                 .mudtSNAME(0).mlngSUB = 110
                 If .fncその他名_get Then
-                    gintDispSort_1308 = CDec(.mudtSNAME(0).mdecVALUE1)
+                    gintDispSort_1308 = .mudtSNAME(0).mdecVALUE1
                 End If
                 .mudtSNAME(0).mlngSUB = 111
                 If .fncその他名_get Then
-                    gintDispSort_1306 = CDec(.mudtSNAME(0).mdecVALUE1)
+                    gintDispSort_1306 = .mudtSNAME(0).mdecVALUE1
                 End If
                 .mudtSNAME(0).mlngSUB = 112
                 If .fncその他名_get Then
-                    gintDispSort_1303 = CDec(.mudtSNAME(0).mdecVALUE1)
+                    gintDispSort_1303 = .mudtSNAME(0).mdecVALUE1
                 End If
 
                 .mudtSNAME(0).mlngSUB = 113
                 If .fncその他名_get Then
-                    gintDispSort_10 = CDec(.mudtSNAME(0).mdecVALUE1)
+                    gintDispSort_10 = .mudtSNAME(0).mdecVALUE1
                 End If
 
                 .mudtSNAME(0).mlngSUB = 114
                 If .fncその他名_get Then
-                    gintDispSort_04 = CDec(.mudtSNAME(0).mdecVALUE1)
+                    gintDispSort_04 = .mudtSNAME(0).mdecVALUE1
                 End If
 
             End With
