@@ -15,9 +15,9 @@ Partial Public Class frmMT0401
     Private mctrlKey(C_MAX_項目) As Control              'Fキー使用対象Ctrlオブジェクト
 
     ''' <summary>
-    ''' Starts at 0, so the screen is in edit mode until this is set to 1.
+    ''' The slip number reserved for the next new slip; 0 until one is reserved.
     ''' </summary>
-    Private mintNewDenp As Integer = 0          '新低区分　0:修正　1:新規
+    Private mintNewDenp As Integer = 0          '新規伝票番号
 
     Private mblnDoubleAction As Boolean = False  '''10/29A
     Private mblnModeASP As Boolean = False       '''11/26

@@ -15,10 +15,10 @@ Partial Public Class frmMT0401
     '  戻値：Boolean型.....True/False(成功/失敗)
     '-------------------------------------------------------------------------------
     Private Function fnc実行処理(ByVal enmMode As modMT0401.処理Mode) As Boolean
-        Dim intReturn As Boolean
+        Dim blnReturn As Boolean
         Dim strMsg As String = ""
         Dim stHead As String = ""
-        Dim mResult As System.Windows.Forms.DialogResult
+        Dim dlgResult As System.Windows.Forms.DialogResult
 
         mblnDoubleAction = True
 
@@ -59,9 +59,9 @@ Partial Public Class frmMT0401
             End Select
             strMsg = stHead & "を実行してもいよろしいですか？　"
 
-            mResult = MessageBox.Show(strMsg, _
+            dlgResult = MessageBox.Show(strMsg, _
                               "確認", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
-            If mResult = System.Windows.Forms.DialogResult.No Then Return False
+            If dlgResult = System.Windows.Forms.DialogResult.No Then Return False
         End If
 
         '---マウスポインタを砂時計に
@@ -93,25 +93,25 @@ Partial Public Class frmMT0401
             .mintM_udt_Max = mrsMEISAI.MaxMRows - 1
             ' This is the last valid index of mudtMB, not its length.
             .mintMB_udt_Max = .mudtMB.Length - 1
-            .mintM_Raed_Max = gintReadMax
+            .mintM_Read_Max = gintReadMax
         End With
         Select Case enmMode
             Case modMT0401.処理Mode.新規
-                intReturn = gobjIDOTZ.FncIdotz_Insert_Syori
+                blnReturn = gobjIDOTZ.FncIdotz_Insert_Syori
                 strMsg = "伝票番号 :    " & txtDenp.Text & " を新規登録しました。"
 
             Case modMT0401.処理Mode.変更
-                intReturn = gobjIDOTZ.FncIdotz_Update_Syori
+                blnReturn = gobjIDOTZ.FncIdotz_Update_Syori
                 strMsg = "伝票番号 :    " & txtDenp.Text & " を変更登録しました。"
 
             Case modMT0401.処理Mode.削除
-                intReturn = gobjIDOTZ.FncIdotz_Delete_Syori
+                blnReturn = gobjIDOTZ.FncIdotz_Delete_Syori
                 strMsg = "伝票番号 :    " & txtDenp.Text & " を削除しました。"
 
         End Select
         ' On success the result stays in the function-key message area. On failure the area is
         ' cleared and a dialog is shown instead.
-        If intReturn Then
+        If blnReturn Then
             'ファンクションキー表示
             CntFP.mcntFPstrMsg = strMsg
             CntFP.cntsubFP_Disp(5)
@@ -128,7 +128,7 @@ Partial Public Class frmMT0401
         '---マウスポインタをもとに戻す
         Me.Cursor = Cursors.Default
 
-        Return intReturn
+        Return blnReturn
 
     End Function
     '-------------------------------------------------------------------------------
@@ -158,7 +158,7 @@ Partial Public Class frmMT0401
         Return strWork
     End Function
     Private Function fncPrint(ByVal strSQL As String) As Boolean
-        Dim mintRet As Integer = -1
+        Dim intRet As Integer = -1
         Dim strMsg As String = ""
         Dim rsREPORT As rptMT0401
 
@@ -178,10 +178,10 @@ Partial Public Class frmMT0401
         End If
         ' A return of 0 means no rows and shows a message. A negative return ends quietly with
         ' only the cursor reset. gdtbPrint is created once and then reused on every call.
-        mintRet = gobjIDOTZ.FncSQL_DataTable_EXEC(strSQL, gdtbPrint)
+        intRet = gobjIDOTZ.FncSQL_DataTable_EXEC(strSQL, gdtbPrint)
         CntFP.mcntFPintPbar(1) = 30
         CntFP.cntsubFP_Disp(6)
-        If mintRet = 0 Then ' データなし
+        If intRet = 0 Then ' データなし
 
             strMsg = "印刷する伝票はありません。"
             MessageBox.Show(strMsg, "確認", _
@@ -190,7 +190,7 @@ Partial Public Class frmMT0401
             Me.Cursor = Cursors.Default
             Return False
 
-        ElseIf mintRet < 0 Then
+        ElseIf intRet < 0 Then
             '---マウスポインタをもとに戻す
             Me.Cursor = Cursors.Default
             Return False

@@ -467,8 +467,8 @@ Partial Public Class frmMT0401
 
         ' Tag must hold a number that indexes gudt項目Data for every control listed in Handles.
         lngIndx = CInt(CType(sender, Control).Tag)
-        cntFP.mcntFPstrMsg = gudt項目Data(lngIndx).strMemo1
-        cntFP.cntsubFP_Disp(5)
+        CntFP.mcntFPstrMsg = gudt項目Data(lngIndx).strMemo1
+        CntFP.cntsubFP_Disp(5)
 
     End Sub
 #End Region
@@ -785,31 +785,31 @@ Partial Public Class frmMT0401
         Select Case mrsMEISAI.ActiveCellKey
 
             Case "JAN"
-                cntFP.mcntFPstrMsg = mXml画面定義.XmlSYOHN & "コードを入力して下さい。 Homeｷｰ 又は ﾀﾞﾌﾞﾙｸﾘｯｸ で商品検索"
+                CntFP.mcntFPstrMsg = mXml画面定義.XmlSYOHN & "コードを入力して下さい。 Homeｷｰ 又は ﾀﾞﾌﾞﾙｸﾘｯｸ で商品検索"
 
             Case "BUMON"
-                cntFP.mcntFPstrMsg = mXml画面定義.XmlBUMON & "コードを入力して下さい"
+                CntFP.mcntFPstrMsg = mXml画面定義.XmlBUMON & "コードを入力して下さい"
 
             Case "KOSU"
-                cntFP.mcntFPstrMsg = "数量を入力して下さい"
+                CntFP.mcntFPstrMsg = "数量を入力して下さい"
 
             Case "DKIN"
-                cntFP.mcntFPstrMsg = "原単価を確認、入力して下さい"
+                CntFP.mcntFPstrMsg = "原単価を確認、入力して下さい"
 
             Case "UKIN"
-                cntFP.mcntFPstrMsg = "売単価を確認、入力して下さい"
+                CntFP.mcntFPstrMsg = "売単価を確認、入力して下さい"
 
             Case "chkDelete"
                 ' New slips have no stored lines, so the check only leaves the row out; in other
                 ' modes it deletes the row.
                 If genmMode = 処理Mode.新規 Then
-                    cntFP.mcntFPstrMsg = "この行を取り消す（登録しない）場合、チェックして下さい"
+                    CntFP.mcntFPstrMsg = "この行を取り消す（登録しない）場合、チェックして下さい"
                 Else
-                    cntFP.mcntFPstrMsg = "この行を削除する場合、チェックして下さい"
+                    CntFP.mcntFPstrMsg = "この行を削除する場合、チェックして下さい"
                 End If
 
         End Select
-        cntFP.cntsubFP_Disp(5)
+        CntFP.cntsubFP_Disp(5)
 
     End Sub
 

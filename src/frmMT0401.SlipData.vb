@@ -527,7 +527,7 @@ Partial Public Class frmMT0401
 
     Private Sub sub表示_1伝票()
 
-        gintReadMax = gobjIDOTZ.mintM_Raed_Max
+        gintReadMax = gobjIDOTZ.mintM_Read_Max
 
         'グローバル配列に退避
         ReDim gudtMeisai(gintReadMax + C_SIZE_INIT)

@@ -108,7 +108,7 @@ Public Class frmMT0401_設定
 
     End Sub
 
-    Private Sub FrmMT1205_設定_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub frmMT0401_設定_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode >= Keys.F1 And e.KeyCode <= Keys.F12 Then
             ' Keys.F1 is 112, so subtracting 111 gives 1 to 12. For example, F12 (123) gives 12,
             ' which is F実行.
@@ -116,7 +116,7 @@ Public Class frmMT0401_設定
         End If
     End Sub
 
-    Private Sub frmMT0401_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
+    Private Sub frmMT0401_設定_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
 
     End Sub
 

@@ -4,12 +4,12 @@ Option Explicit On
 Public Class frmViewMT0401
 
     ' フォームロード
-    Private Sub frmVieWMT0401_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub frmViewMT0401_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 
     End Sub
 
     ' 表示後に画面を更新する
-    Private Sub frmVieWMT0401_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub frmViewMT0401_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         Me.Refresh()
     End Sub
 
@@ -17,7 +17,7 @@ Public Class frmViewMT0401
     ''' F1 and F9 reach this handler even when the viewer has focus, because the constructor sets
     ''' KeyPreview.
     ''' </summary>
-    Private Sub frmVieWMT0401_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles Me.KeyDown
+    Private Sub frmViewMT0401_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.F1 Then
             Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
             Me.Close()
@@ -81,7 +81,7 @@ Public Class frmViewMT0401
             MT0401.gobjCommDB.pfcGetSysdate()
             ' The sequence number is fetched only after a confirmed print, so a cancelled dialog
             ' neither consumes a number nor writes a log line.
-            MT0401.gobjCommDB.pfcGetRrinrSEQ_999()
+            MT0401.gobjCommDB.pfcGetPrintSEQ_999()
 
             ' The sequence is padded to eight digits, for example 42 becomes "00000042".
             gobjCommDB.psbログ出力(gstrPGMID & _
@@ -97,7 +97,7 @@ Public Class frmViewMT0401
 
     End Sub
 
-    Private Sub virPrtViewer_ToolClick(ByVal sender As Object, ByVal e As DataDynamics.ActiveReports.Toolbar.ToolClickEventArgs) Handles Viewer1.ToolClick
+    Private Sub Viewer1_ToolClick(ByVal sender As Object, ByVal e As DataDynamics.ActiveReports.Toolbar.ToolClickEventArgs) Handles Viewer1.ToolClick
         'ツールクリックイベント
         '印刷ボタン（F9)のときは単票印刷処理
         Select Case e.Tool.Id

@@ -24,7 +24,7 @@ Public Class mFrmMCalender
     Private Sub mFrmMCalender_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         ' Backward moves are clamped to the calendar's MinDate, because SelectionEnd below MinDate
         ' throws. For example, Up from 1900/01/03 gives 1899/12/27, which is set to 1900/01/01.
-        Dim lngMINDT As Date = CType("1900/01/01", Date)
+        Dim dtmMINDT As Date = CType("1900/01/01", Date)
 
         'キー押下時イベント***************************************************
         Select Case e.KeyCode
@@ -36,8 +36,8 @@ Public Class mFrmMCalender
                 Me.Close()
             Case Keys.Up
                 '↑1週間戻す処理
-                If mclMCalender1.SelectionEnd.AddDays(-7) < lngMINDT Then
-                    mclMCalender1.SelectionEnd = lngMINDT
+                If mclMCalender1.SelectionEnd.AddDays(-7) < dtmMINDT Then
+                    mclMCalender1.SelectionEnd = dtmMINDT
                 Else
                     mclMCalender1.SelectionEnd = mclMCalender1.SelectionEnd.AddDays(-7)
                 End If
@@ -46,8 +46,8 @@ Public Class mFrmMCalender
                 mclMCalender1.SelectionEnd = mclMCalender1.SelectionEnd.AddDays(7)
             Case Keys.PageUp
                 'PgUp1ヶ月戻す処理
-                If mclMCalender1.SelectionEnd.AddMonths(-1) < lngMINDT Then
-                    mclMCalender1.SelectionEnd = lngMINDT
+                If mclMCalender1.SelectionEnd.AddMonths(-1) < dtmMINDT Then
+                    mclMCalender1.SelectionEnd = dtmMINDT
                 Else
                     mclMCalender1.SelectionEnd = mclMCalender1.SelectionEnd.AddMonths(-1)
                 End If
@@ -59,8 +59,8 @@ Public Class mFrmMCalender
                 mclMCalender1.SelectionEnd = mclMCalender1.SelectionEnd.AddDays(1)
             Case Keys.Left
                 '←1日戻す処理
-                If mclMCalender1.SelectionEnd.AddDays(-1) < lngMINDT Then
-                    mclMCalender1.SelectionEnd = lngMINDT
+                If mclMCalender1.SelectionEnd.AddDays(-1) < dtmMINDT Then
+                    mclMCalender1.SelectionEnd = dtmMINDT
                 Else
                     mclMCalender1.SelectionEnd = mclMCalender1.SelectionEnd.AddDays(-1)
                 End If

@@ -60,11 +60,11 @@ Module modMT0401
         伝票番号 = 9
     End Enum
 
+    Public gstrName As String = "NNS_MATE"
+    Public gstrVER As String = ""
     ''' <summary>
     ''' Program ID written into gobjCommDB before the common start call.
     ''' </summary>
-    Public gstrName As String = "NNS_MATE"
-    Public gstrVER As String = ""
     Public gstrPGMID As String = "MT0401"
     Public Enum 処理Mode
         新規 = 0

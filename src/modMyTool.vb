@@ -183,17 +183,17 @@ Module modMyTool
     ''' </summary>
     ''' <param name="sender">TextBox.EnterまたはLeaveイベントの時はsenderを引数として渡す</param>
     Public Sub subShowCalendar(ByVal sender As Object)
-        Dim mtxtTextBox As Control
+        Dim ctrlTextBox As Control
 
         ' sender must be a Control. The dialog opens only for an enabled control, and the text
         ' changes only when a date was chosen.
-        mtxtTextBox = CType(sender, Control)
+        ctrlTextBox = CType(sender, Control)
 
-        If mtxtTextBox.Enabled Then
+        If ctrlTextBox.Enabled Then
             Call mFrmMCalender.ShowDialog()
 
             If mFrmMCalender.mblnOutFlag Then
-                mtxtTextBox.Text = Format(mFrmMCalender.mdtmOutDate, "yyyy/MM/dd")
+                ctrlTextBox.Text = Format(mFrmMCalender.mdtmOutDate, "yyyy/MM/dd")
             End If
 
         End If

@@ -12,10 +12,10 @@ Public Class rptMT0401
 	Dim mintLineGyo As Integer = 0		'行カウント
 
 	Private Sub rptMT0401_DataInitialize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.DataInitialize
-		Dim strMsg486 As String
-		Dim strMsg251 As String
-		Dim strMsg252 As String
-		Dim strMsg001 As String
+		Dim strTENPO As String
+		Dim strTANTO As String
+		Dim strBUMON As String
+		Dim strSYOHN As String
 		With Me.GroupHeader1
             .DataField = "TENPO"
             .GroupKeepTogether = GroupKeepTogether.All
@@ -59,18 +59,18 @@ Public Class rptMT0401
 		Me.lblDATE.Text = Format(Now, "印字日時 : yyyy年MM月dd日 HH:mm:ss")
 
 		'マスタ名取得
-		strMsg486 = gstrMsg店舗未登録.Replace(" 未登録", "")
-        strMsg251 = gstrMsg担当者未登録.Replace(" 未登録", "")
-        strMsg252 = gstrMsg部門未登録.Replace(" 未登録", "")
-        strMsg001 = gstrMsg商品未登録.Replace(" 未登録", "")
+		strTENPO = gstrMsg店舗未登録.Replace(" 未登録", "")
+        strTANTO = gstrMsg担当者未登録.Replace(" 未登録", "")
+        strBUMON = gstrMsg部門未登録.Replace(" 未登録", "")
+        strSYOHN = gstrMsg商品未登録.Replace(" 未登録", "")
 
 		With Me
-            .Label4.Text = strMsg486 & "間移動 伝票"
-            .Label1.Text = "　　振替先 ： " & strMsg486 & "名"
-            .Label2.Text = "    振替元 ： " & strMsg486 & "名"
-            .lblH5.Text = " " & strMsg251 & "コード ： " & strMsg251 & "名"
-            .lblH17.Text = strMsg001 & "名 ／ " & strMsg252 & "名"
-            .lblH18.Text = strMsg001 & "コード"
+            .Label4.Text = strTENPO & "間移動 伝票"
+            .Label1.Text = "　　振替先 ： " & strTENPO & "名"
+            .Label2.Text = "    振替元 ： " & strTENPO & "名"
+            .lblH5.Text = " " & strTANTO & "コード ： " & strTANTO & "名"
+            .lblH17.Text = strSYOHN & "名 ／ " & strBUMON & "名"
+            .lblH18.Text = strSYOHN & "コード"
 		End With
 
 		If gbln数量小数桁 = True Then

@@ -114,7 +114,7 @@ Namespace clsCommDB
         End Function
 
         '概要：文書管理連番(印字)の採番
-        Public Function pfcGetRrinrSEQ_999() As Boolean
+        Public Function pfcGetPrintSEQ_999() As Boolean
             mintPrintSEQ_999 = fncGetSEQ("PRINT")
             Return mintPrintSEQ_999 > 0
         End Function

@@ -74,7 +74,7 @@ Namespace clsIDOT
         Public mstrPGMID As String = ""         'プログラムID
         Public mintM_udt_Max As Integer         'mudtM の最終明細行
         Public mintMB_udt_Max As Integer        'mudtMB の最終行
-        Public mintM_Raed_Max As Integer        '読込んだ明細行数
+        Public mintM_Read_Max As Integer        '読込んだ明細行数
         Public mudtM() As Data_M                '明細(1から)
         Public mudtMB() As Data_M               'バラ(1から)
         Public mudtKey As Data_Key              '伝票キー
@@ -122,7 +122,7 @@ Namespace clsIDOT
         End Function
 
         ''' <summary>
-        ''' mudtKey (連番まで)の伝票の明細行を mudtM(1～) に読み、mintM_Raed_Max に行数、
+        ''' mudtKey (連番まで)の伝票の明細行を mudtM(1～) に読み、mintM_Read_Max に行数、
         ''' mudtKey に相手店舗と伝票日付を入れる。無ければ False。
         ''' </summary>
         Public Function FncIdotz_DATA_Get() As Boolean
@@ -147,8 +147,8 @@ Namespace clsIDOT
             End Try
             If lstM.Count = 0 Then Return False
 
-            mintM_Raed_Max = lstM.Count
-            ReDim mudtM(mintM_Raed_Max)
+            mintM_Read_Max = lstM.Count
+            ReDim mudtM(mintM_Read_Max)
             lstM.CopyTo(mudtM, 1)
             Return True
         End Function
