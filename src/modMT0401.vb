@@ -14,7 +14,7 @@ Module modMT0401
     Public gintIni端末 As Integer                           '端末
     Public gstrIni端末名称 As String                        '端末名称
     Public glngIni担当者 As Long                            '初期担当者
-    Public gintInt複数起動 As Integer                       '0:終了時再起動しない 1:終了時再起動
+    Public gintIni複数起動 As Integer                       '0:終了時再起動しない 1:終了時再起動
     Public gstrIniオラクル As String                        'オラクル・パス（'で表現:ﾁｪｯｸ有り　*で表現:ﾁｪｯｸ無し）
     Public gstrIniCSV_READ_PATH As String                   'ファイル優先で読込ディレクトリパス
     Public gstrIniCSV_READ_PATHLast As String               '最終読込ディレクトリパス
@@ -226,7 +226,7 @@ Module modMT0401
         gstrIni端末名称 = gobjCommDB.Xml初期設定.Xml端末名称
         ' Staff code is converted with CLng because it is held as Long, unlike the other codes.
         glngIni担当者 = CLng(gobjCommDB.Xml初期設定.Xml担当者)
-        gintInt複数起動 = CInt(gobjCommDB.Xml初期設定.Xml複数起動)
+        gintIni複数起動 = CInt(gobjCommDB.Xml初期設定.Xml複数起動)
         gstrIniオラクル = gobjCommDB.Xml初期設定.Xmlオラクル
         gstrIniCSV_READ_PATH = gobjCommDB.Xml初期設定.XmlCSV_READ_PATH
         gstrIniCSV_READ_PATHLast = gobjCommDB.Xml初期設定.XmlCSV_READ_PATHLast
