@@ -617,7 +617,6 @@ Partial Public Class frmMT0401
         ' order as the table rows.
         txtOutTenpo.Text = gdtbTENPO.Rows(cboOutTenpo.SelectedIndex).Item("CD").ToString
         lblOutTenpoNM.Text = gdtbTENPO.Rows(cboOutTenpo.SelectedIndex).Item("NM").ToString
-        txtInTenpo.Focus()
     End Sub
 
     Private Sub cboInTenpo_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboInTenpo.DropDown
@@ -632,7 +631,6 @@ Partial Public Class frmMT0401
     Private Sub cboInTenpo_SelectionChangeCommitted(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboInTenpo.SelectionChangeCommitted
         txtInTenpo.Text = gdtbTENPO.Rows(cboInTenpo.SelectedIndex).Item("CD").ToString
         lblInTenpoNM.Text = gdtbTENPO.Rows(cboInTenpo.SelectedIndex).Item("NM").ToString
-        txtTanto.Focus()
     End Sub
 
     Private Sub cboTanto_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboTanto.DropDown
@@ -647,7 +645,6 @@ Partial Public Class frmMT0401
     Private Sub cboTanto_SelectionChangeCommitted(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboTanto.SelectionChangeCommitted
         txtTanto.Text = gdtbTANTO.Rows(cboTanto.SelectedIndex).Item("CD").ToString
         lblTantoNM.Text = gdtbTANTO.Rows(cboTanto.SelectedIndex).Item("NM").ToString
-        txtBiko.Focus()
     End Sub
 
 #End Region

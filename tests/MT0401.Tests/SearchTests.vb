@@ -19,11 +19,13 @@ Public Class SearchTests
             ' its width back once the list is closed.
             For Each pick In {Tuple.Create(s.Form.cboOutTenpo, 1), Tuple.Create(s.Form.cboInTenpo, 2), Tuple.Create(s.Form.cboTanto, 0)}
                 Dim intWidth As Integer = pick.Item1.Width
-                For Each strEvent In {"OnDropDown", "OnSelectionChangeCommitted", "OnDropDownClosed"}
-                    If strEvent = "OnSelectionChangeCommitted" Then pick.Item1.SelectedIndex = pick.Item2
-                    GetType(ComboBox).GetMethod(strEvent, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
-                        .Invoke(pick.Item1, New Object() {EventArgs.Empty})
-                Next
+                pick.Item1.Focus()
+                pick.Item1.DroppedDown = True
+                pick.Item1.SelectedIndex = pick.Item2
+                GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+                    .Invoke(pick.Item1, New Object() {EventArgs.Empty})
+                Assert.True(pick.Item1.DroppedDown)     ' no focus move closes the list under the pick
+                pick.Item1.DroppedDown = False
                 Assert.Equal(intWidth, pick.Item1.Width)
             Next
             Assert.Equal("2", s.Form.txtOutTenpo.Text)
