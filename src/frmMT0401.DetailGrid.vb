@@ -81,6 +81,7 @@ Partial Public Class frmMT0401
                             e.Handled = True
                         End If
                     End If
+                    objEOS.Dispose()
                 End If
 
             'Home　商品名検索

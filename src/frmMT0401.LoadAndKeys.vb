@@ -675,6 +675,7 @@ Partial Public Class frmMT0401
                     Me.subFkey_Function()
                     subSetFocus_KeyControl()
                 End If
+                fPassW?.Dispose()
             Case F削除
                 'PassCheckCode
                 Dim fPassW As FrmPassWard.frmPassW = Nothing
@@ -689,6 +690,7 @@ Partial Public Class frmMT0401
                     Me.subFkey_Function()
                     subSetFocus_KeyControl()
                 End If
+                fPassW?.Dispose()
             Case F印刷
                 Dim strPrintSQL As String
                 Dim intKbn As Integer
@@ -801,6 +803,7 @@ Partial Public Class frmMT0401
                         Me.txtDenp.Text = mintNewDenp.ToString
                     End If
                 End If
+                dlgx.Dispose()
                 dlgx = Nothing
                 CntFP.cntsubFP_Disp(1)
                 Me.subSetFocus_KeyControl()

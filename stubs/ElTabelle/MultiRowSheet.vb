@@ -717,6 +717,7 @@ Namespace GrapeCity.Win.ElTabelle
             End If
             If mblnEditing Then
                 If Not mtxt.Focused Then subFocus(mtxt)
+                If HighlightEditText Then mtxt.SelectAll()
             Else
                 subBeginEdit()
                 If Not mblnEditing AndAlso Not mdgv.Focused Then subFocus(mdgv)

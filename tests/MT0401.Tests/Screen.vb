@@ -197,6 +197,11 @@ Friend NotInheritable Class Screen
         Next
     End Sub
 
+    ''' <summary>The dialogs of type T that were shown and are not disposed.</summary>
+    Public Function Undisposed(Of T As Form)() As IEnumerable(Of T)
+        Return mForms.OfType(Of T)().Where(Function(f) Not f.IsDisposed)
+    End Function
+
     ''' <summary>A value from the database, read through the program's own connection.</summary>
     Public Shared Function Scalar(ByVal strSQL As String) As Object
         If gobjCommDB Is Nothing Then

@@ -79,6 +79,7 @@ Public Class SearchTests
                                                  End Sub))
             s.Press(edit, Keys.Add)
             Assert.Equal("4900000000030", s.Form.mrsMEISAI(0, "JAN").Text)
+            Assert.Empty(s.Undisposed(Of frmEosCode)())
 
             s.Form.mrsMEISAI.ActiveCellKey = "JAN"
             s.Form.mrsMEISAI.ActiveCell.Text = "9999"

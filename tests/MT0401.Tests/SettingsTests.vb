@@ -22,6 +22,7 @@ Public Class SettingsTests
             Shifted(s, Keys.F5)
             Assert.False(s.Form.txtBiko.Visible)
             Assert.Equal("3", s.Form.txtInTenpo.Text)
+            Assert.Empty(s.Undisposed(Of frmMT0401_設定)())
         End Using
         Using s As New Screen(blnKeepSettings:=True)
             Assert.False(s.Form.txtBiko.Visible)

@@ -83,6 +83,7 @@ Public Class SlipTests
                 s.Answer(Screen.Enter(Of FrmPassWard.frmPassW)("4321", "OK"))
                 s.FKey(8)
                 Assert.Equal(処理Mode.削除, genmMode)
+                Assert.Empty(s.Undisposed(Of FrmPassWard.frmPassW)())
             Finally
                 gintIni伝票変更Pass = 0
             End Try
